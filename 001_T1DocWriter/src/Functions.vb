@@ -107,7 +107,7 @@ Module Functions
 
             ' CiAnywhere rows are matched by environment alone. When several configurations in one
             ' environment have a URL, the last one processed wins.
-            If configEntry.BrowserBasedAppsAppsUrl.Length > 0 Then
+            If configEntry.BrowserBasedAppsAppsUrl <> "" Then
 
                 For Each rowCiA As DataRow In DataSets.dsCiA.Tables(0).Rows
 
@@ -199,7 +199,7 @@ Module Functions
                 ' This finds the TB database whose instance and login the checks below compare
                 ' against. If several rows match, the last one is used.
                 For Each row As DataRow In DataSets.dsDatabases.Tables(0).Rows
-                    If CInt(row2.Item("SEC_ID").ToString.ToUpper) = CInt(row.Item("DB_SEC_ID").ToString.ToUpper) Then
+                    If CInt(row2.Item("SEC_ID").ToString.ToUpper) = CInt(row.Item("DB_CONF_ID").ToString.ToUpper) Then
                         If row.Item("DB_SystemID").ToString.ToUpper = "TB" Then
                             vPR = row.Item("DB_Instance").ToString
                             vP1 = row.Item("DB_Login").ToString
@@ -207,7 +207,7 @@ Module Functions
                     End If
                 Next
                 For Each row As DataRow In DataSets.dsDatabases.Tables(0).Rows
-                    If CInt(row2.Item("SEC_ID").ToString) = CInt(row.Item("DB_SEC_ID").ToString) Then
+                    If CInt(row2.Item("SEC_ID").ToString) = CInt(row.Item("DB_CONF_ID").ToString) Then
                         If row2.Item("SEC_Suite").ToString.ToUpper = "CES" Then
                             If row.Item("DB_SystemID").ToString.ToUpper = "P1" Then
                                 ' The same instance and the same login means this database sits

@@ -42,7 +42,7 @@ Module ReadEASConfig
             If xmlNodes.Count > 0 Then
                 For Each xmlNode In xmlNodes
                     ' A suite without an id attribute throws here and stops the load.
-                    subLoadEnvironments(xmlNode.InnerXml, xmlNode.Attributes.Item("id").Value)
+                    subLoadEnvironments(xmlNode.InnerXml, xmlNode.Attributes("id").Value)
                 Next
             End If
 
@@ -83,7 +83,7 @@ Module ReadEASConfig
                     If dr("SE_Selected").ToString Then
                         ' Ids are matched trimmed and case-insensitively. Each matching selected
                         ' row loads the environment once, so duplicate SE_Env rows load it twice.
-                        If dr("SE_Env").ToString.Trim.ToUpper = xmlNode.Attributes.Item("id").Value.Trim.ToUpper Then
+                        If dr("SE_Env").ToString.Trim.ToUpper = xmlNode.Attributes("id").Value.Trim.ToUpper Then
                             subLoadPath(xmlNode.InnerXml, varSuiteName)
                         End If
                     End If
@@ -248,10 +248,10 @@ Module ReadEASConfig
             For Each xmlNode In xmlNodes
                 ' Ci2DP roles are left out for suite servers, while the series loader keeps every
                 ' role.
-                If xmlNode.Attributes.Item("Id").Value <> "Ci2DP" Then
+                If xmlNode.Attributes("Id").Value <> "Ci2DP" Then
                     drRole = dsRoles.Tables(0).NewRow
                     drRole("SR_S_ID") = varServerID
-                    drRole("SR_Role") = xmlNode.Attributes.Item("Id").Value
+                    drRole("SR_Role") = xmlNode.Attributes("Id").Value
                     drRole("SR_Suite") = varSuiteName
                     drRole("SR_Env") = varEnvName
                     dsRoles.Tables(0).Rows.Add(drRole)
@@ -275,8 +275,8 @@ Module ReadEASConfig
             For Each xmlNode In xmlNodes
                 For Each dr As DataRow In dsSelectedEnvironments.Tables(0).Rows
                     If dr("SE_Selected").ToString Then
-                        If dr("SE_Env").ToString.Trim.ToUpper = xmlNode.Attributes.Item("id").Value.Trim.ToUpper Then
-                            varEnv = xmlNode.Attributes.Item("id").Value
+                        If dr("SE_Env").ToString.Trim.ToUpper = xmlNode.Attributes("id").Value.Trim.ToUpper Then
+                            varEnv = xmlNode.Attributes("id").Value
                             subLoadPathCiA(xmlNode.InnerXml, varEnv)
                         End If
                     End If
@@ -424,7 +424,7 @@ Module ReadEASConfig
             For Each xmlNode In xmlNodes
                 drRole = dsRoles.Tables(0).NewRow
                 drRole("SR_S_ID") = varServerID
-                drRole("SR_Role") = xmlNode.Attributes.Item("Id").Value
+                drRole("SR_Role") = xmlNode.Attributes("Id").Value
                 ' Series roles carry no suite.
                 drRole("SR_Suite") = ""
                 drRole("SR_Env") = varEnv
@@ -549,23 +549,23 @@ Module ReadEASConfig
 
                     ' Ids compare exactly, case included. A RoleProperty without an Id attribute
                     ' throws and is reported by the Catch.
-                    If xmlNode.Attributes.Item("Id").Value = "IisApplicationPoolQueueLength" Then
+                    If xmlNode.Attributes("Id").Value = "IisApplicationPoolQueueLength" Then
                         gIISAppPoolQueueLength = xmlNode.InnerText
                     End If
 
-                    If xmlNode.Attributes.Item("Id").Value = "IisApplicationPoolRecyclingRegularTimeInterval" Then
+                    If xmlNode.Attributes("Id").Value = "IisApplicationPoolRecyclingRegularTimeInterval" Then
                         gIISAppPoolRecycleTime = xmlNode.InnerText
                     End If
 
-                    If xmlNode.Attributes.Item("Id").Value = "IisApplicationPoolStartMode" Then
+                    If xmlNode.Attributes("Id").Value = "IisApplicationPoolStartMode" Then
                         gIISAppPoolStartMode = xmlNode.InnerText
                     End If
 
-                    If xmlNode.Attributes.Item("Id").Value = "IisApplicationPoolIdleTimeoutAction" Then
+                    If xmlNode.Attributes("Id").Value = "IisApplicationPoolIdleTimeoutAction" Then
                         gIISAppPoolIdleTimeoutAction = xmlNode.InnerText
                     End If
 
-                    If xmlNode.Attributes.Item("Id").Value = "IisApplicationPreloadEnabled" Then
+                    If xmlNode.Attributes("Id").Value = "IisApplicationPreloadEnabled" Then
                         gIISAppPoolIdlePreloadEnabled = xmlNode.InnerText
                     End If
 
@@ -604,7 +604,7 @@ Module ReadEASConfig
             xmlNodes = xmlDoc.SelectNodes("/EnvironmentsConfiguration/EnvironmentSuites/EnvironmentSuite/Environments/Environment")
             If xmlNodes.Count > 0 Then
                 For Each xmlNode In xmlNodes
-                    subAddEnvsToDS(xmlNode.Attributes.Item("id").Value)
+                    subAddEnvsToDS(xmlNode.Attributes("id").Value)
                 Next
             End If
 
@@ -662,7 +662,7 @@ Module ReadEASConfig
             For Each xmlNode In xmlNodes
                 ' Exact, case-sensitive match. When several environments share the id the last one
                 ' wins, and "" is returned when none matches.
-                If xmlNode.Attributes.Item("id").Value = lEnv Then
+                If xmlNode.Attributes("id").Value = lEnv Then
                     varDefaultValue = funGetDefaultValue(xmlNode.InnerXml)
                 End If
             Next
