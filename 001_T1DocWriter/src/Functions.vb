@@ -558,6 +558,7 @@ Module Functions
         For i As Integer = lMax To 0 Step -1
 
             lQuery = ""
+            lRowNo = 7
 
             Dim row As DataRow
             row = DataSets.dsSuiteEnvs.Tables(0).Rows(i)

@@ -17,6 +17,13 @@ namespace DevExpress.XtraEditors
     {
         public XtraForm() { Appearance = new AppearanceObject(this); }
         public AppearanceObject Appearance { get; }
+        // Mono scales the outer Size of a form with AutoScaleMode Font, cutting off the bottom; keep the client area in step.
+        protected override void ScaleControl(SizeF factor, BoundsSpecified specified)
+        {
+            var cs = ClientSize;
+            base.ScaleControl(factor, specified);
+            ClientSize = new Size((int)Math.Round(cs.Width * factor.Width), (int)Math.Round(cs.Height * factor.Height));
+        }
     }
 
     public class LabelControl : Label
@@ -83,7 +90,13 @@ namespace DevExpress.XtraEditors
     public class CheckedComboBoxEdit : TextBox
     {
         object value;
-        public CheckedComboBoxEdit() { ReadOnly = true; Properties = new RepositoryItemCheckedComboBoxEdit(); }
+        readonly ContextMenuStrip menu = new ContextMenuStrip();
+        public CheckedComboBoxEdit()
+        {
+            ReadOnly = true;
+            Properties = new RepositoryItemCheckedComboBoxEdit();
+            menu.Closing += (s, a) => { if (a.CloseReason == ToolStripDropDownCloseReason.ItemClicked) a.Cancel = true; };
+        }
         public RepositoryItemCheckedComboBoxEdit Properties { get; }
         public event EventHandler EditValueChanged;
         public object EditValue
@@ -99,10 +112,10 @@ namespace DevExpress.XtraEditors
         protected override void OnClick(EventArgs e)
         {
             base.OnClick(e);
-            var menu = new ContextMenuStrip();
+            menu.Items.Clear();
             foreach (var it in Properties.Items)
             {
-                var mi = new ToolStripMenuItem(it.Description) { CheckOnClick = true, Checked = it.CheckState == CheckState.Checked, Tag = it };
+                var mi = new ToolStripMenuItem(it.Description) { CheckOnClick = true, Checked = it.CheckState == CheckState.Checked };
                 mi.CheckedChanged += (s, a) =>
                 {
                     it.CheckState = mi.Checked ? CheckState.Checked : CheckState.Unchecked;
@@ -110,7 +123,6 @@ namespace DevExpress.XtraEditors
                 };
                 menu.Items.Add(mi);
             }
-            menu.Closing += (s, a) => { if (a.CloseReason == ToolStripDropDownCloseReason.ItemClicked) a.Cancel = true; };
             menu.Show(this, 0, Height);
         }
     }

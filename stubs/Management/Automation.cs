@@ -63,17 +63,9 @@ namespace System.Management.Automation
                 {
                     for (int i = 0; i < 4; i++) if (new Ping().Send(a, 1000).Status == IPStatus.Success) return true;
                 }
-                catch (InvalidOperationException) { if (RpcPortAnswers(a)) return true; } // Mono's Ping needs root or a ping tool
+                catch (InvalidOperationException) { } // Mono's Ping needs root or a ping tool: no answer
             }
             return false;
-        }
-
-        // Any answer on the RPC endpoint mapper port (accepted or refused) shows the host is there.
-        static bool RpcPortAnswers(IPAddress a)
-        {
-            using (var c = new TcpClient(a.AddressFamily))
-                try { return c.ConnectAsync(a, 135).Wait(2000); }
-                catch (AggregateException e) { return (e.InnerException as SocketException)?.SocketErrorCode == SocketError.ConnectionRefused; }
         }
     }
 }

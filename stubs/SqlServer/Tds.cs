@@ -3,6 +3,7 @@ using System.Globalization;
 using System.Net;
 using System.Net.Sockets;
 using System.Text;
+using System.Text.RegularExpressions;
 using Microsoft.Data.Sqlite;
 
 static class Program
@@ -45,7 +46,7 @@ sealed class Session(TcpClient client, Instance inst, int spid)
                 Send();
             }
         }
-        catch (IOException) { }
+        catch (Exception) { }
         finally { Send(); db?.Dispose(); client.Close(); }
     }
 
@@ -136,6 +137,7 @@ sealed class Session(TcpClient client, Instance inst, int spid)
         int skip = BitConverter.ToInt32(d, 0); // ALL_HEADERS
         string sql = Encoding.Unicode.GetString(d, skip, d.Length - skip);
         bool sent = false;
+        long mark = buf.Length; // end of the last complete result set
         try
         {
             Instance.RefreshTables(db);
@@ -147,6 +149,7 @@ sealed class Session(TcpClient client, Instance inst, int spid)
                 int n = r.FieldCount;
                 var rows = new List<object[]>();
                 var decl = Enumerable.Range(0, n).Select(i => r.GetDataTypeName(i).ToUpperInvariant()).ToArray();
+                var names = Enumerable.Range(0, n).Select(r.GetName).ToArray();
                 while (r.Read()) { var v = new object[n]; r.GetValues(v); rows.Add(v); }
                 more = r.NextResult();
                 if (n == 0) continue;
@@ -158,7 +161,7 @@ sealed class Session(TcpClient client, Instance inst, int spid)
                     w.Write(0u); w.Write((ushort)1); // user type, flags: nullable
                     if (types[i] == 's') { w.Write((byte)0xE7); w.Write((ushort)8000); w.Write(Collation); }
                     else { w.Write((byte)(types[i] == 'b' ? 0x68 : 0x26)); w.Write((byte)Size(types[i])); }
-                    BVarChar(w, r.GetName(i));
+                    BVarChar(w, names[i]);
                 }
                 foreach (var row in rows)
                 {
@@ -167,12 +170,14 @@ sealed class Session(TcpClient client, Instance inst, int spid)
                 }
                 Done((ushort)(0x10 | (more ? 1 : 0)), 0xC1, rows.Count);
                 sent = true;
+                mark = buf.Length;
             }
             if (!sent) Done(0x10, 0xC3, Math.Max(0, r.RecordsAffected));
         }
-        catch (Exception e) when (e is SqliteException || e is FormatException || e is InvalidCastException || e is OverflowException)
+        catch (Exception e)
         {
-            var m = System.Text.RegularExpressions.Regex.Match(e.Message, @"no such (table|column): ([\w.]+)");
+            buf.SetLength(mark);
+            var m = Regex.Match(e.Message, @"no such (table|column): ([\w.]+)");
             if (m.Success && m.Groups[1].Value == "table") Error(208, 1, 16, $"Invalid object name '{m.Groups[2].Value}'.");
             else if (m.Success) Error(207, 1, 16, $"Invalid column name '{m.Groups[2].Value}'.");
             else Error(102, 1, 16, e.Message);
