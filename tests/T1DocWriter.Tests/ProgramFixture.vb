@@ -5,7 +5,9 @@ Imports System.Reflection
 ''' per process. The sample installation is opened through the program's own load path.
 ''' </summary>
 Public Class ProgramFixture
-    Public ReadOnly Main As DocCreator
+    Implements IDisposable
+
+    Public Main As DocCreator
     Public ReadOnly Sample As String
 
     Public Sub New()
@@ -16,14 +18,42 @@ Public Class ProgramFixture
         Environment.CurrentDirectory = root
         Sample = Path.Combine(root, "tests", "data", "T1EnvironmentsConfiguration.xml")
         gAppPath = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Path.DirectorySeparatorChar)
-        Main = New DocCreator()
-        Main.Show()
-        Application.DoEvents()
-        OpenSample()
+        ' The windows live on one thread with its own message loop, as in the program.
+        Dim ready As New Threading.ManualResetEvent(False)
+        Dim uiThread As New Threading.Thread(
+            Sub()
+                Main = New DocCreator()
+                Main.Show()
+                ready.Set()
+                Application.Run()
+            End Sub)
+        uiThread.SetApartmentState(Threading.ApartmentState.STA)
+        uiThread.IsBackground = True
+        uiThread.Start()
+        ready.WaitOne()
+        Run(Sub() OpenSample())
+    End Sub
+
+    ''' <summary>Runs action on the windows' thread; its failure fails the caller.</summary>
+    Public Sub Run(action As Action)
+        Dim failure As Exception = Nothing
+        Main.Invoke(Sub()
+                        Try
+                            action()
+                        Catch ex As Exception
+                            failure = ex
+                        End Try
+                    End Sub)
+        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Main.Invoke(Sub() Application.ExitThread())
     End Sub
 
     ''' <summary>Opens the sample as Browse does after its file dialog, ticking every environment.</summary>
     Public Function OpenSample() As List(Of String)
+        Main.txtInstallationServerHomeLocation.Text = Sample
         Return UI.Drive(Of frmSelectEnvironments)(
             Sub() Main.subLoadApplication(Sample),
             Sub(f)
@@ -45,35 +75,50 @@ Public Module UI
     Private ReadOnly MessageText As FieldInfo = GetType(Form).Assembly.GetType("System.Windows.Forms.MessageBox+MessageBoxForm") _
         .GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
 
-    ''' <summary>
-    ''' Runs body; the first T that opens is handed to answer, and every message box is closed.
-    ''' Returns the message boxes' texts.
-    ''' </summary>
-    Public Function Drive(Of T As Form)(body As Action, answer As Action(Of T)) As List(Of String)
-        Dim messages As New List(Of String)
-        Dim answered As Boolean = False
-        Dim timer As New Timer With {.Interval = 50}
-        AddHandler timer.Tick,
+    Private ReadOnly Messages As New List(Of String)
+    Private ReadOnly Closer As Timer = StartCloser()
+
+    ''' <summary>Closes every message box the program opens, keeping its text.</summary>
+    Private Function StartCloser() As Timer
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick,
             Sub()
                 For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                    If Not f.Visible Then Continue For
-                    If f.GetType() Is MessageText.DeclaringType Then
-                        messages.Add(CStr(MessageText.GetValue(f)))
+                    If f.Visible AndAlso f.GetType() Is MessageText.DeclaringType Then
+                        Messages.Add(CStr(MessageText.GetValue(f)))
                         f.Close()
-                    ElseIf TypeOf f Is T AndAlso Not answered Then
-                        answered = True
-                        f.BeginInvoke(Sub() answer(CType(f, T)))
                     End If
                 Next
             End Sub
-        timer.Start()
+        t.Start()
+        Return t
+    End Function
+
+    ''' <summary>
+    ''' Runs body; the first T that opens is handed to answer. Returns the texts of the message
+    ''' boxes closed meanwhile.
+    ''' </summary>
+    Public Function Drive(Of T As Form)(body As Action, answer As Action(Of T)) As List(Of String)
+        Dim first As Integer = Messages.Count
+        Dim seen As Boolean = False
+        Dim opener As New Timer With {.Interval = 50}
+        AddHandler opener.Tick,
+            Sub()
+                Dim f = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(w) w.Visible)
+                If f Is Nothing Then Return
+                opener.Stop()
+                seen = True
+                answer(f)
+            End Sub
+        opener.Start()
         Try
             body()
         Finally
-            timer.Stop()
-            timer.Dispose()
+            opener.Stop()
+            opener.Dispose()
         End Try
-        Return messages
+        Assert.True(seen, GetType(T).Name & " did not open: " & String.Join(" / ", Messages.Skip(first)))
+        Return Messages.Skip(first).ToList()
     End Function
 
     ''' <summary>
@@ -82,10 +127,8 @@ Public Module UI
     ''' </summary>
     Public Function Open(Of T As Form)(opener As Action, check As Action(Of T)) As List(Of String)
         Dim failure As Exception = Nothing
-        Dim seen As Boolean = False
         Dim messages = Drive(Of T)(opener,
             Sub(f)
-                seen = True
                 Try
                     check(f)
                 Catch ex As Exception
@@ -95,7 +138,6 @@ Public Module UI
                 End Try
             End Sub)
         If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
-        Assert.True(seen, GetType(T).Name & " did not open: " & String.Join(" / ", messages))
         Return messages
     End Function
 End Module
