@@ -94,6 +94,14 @@ Public Module UI
         Return t
     End Function
 
+    ''' <summary>Runs body and returns the texts of the message boxes it showed.</summary>
+    Public Function Said(body As Action) As List(Of String)
+        Dim first As Integer = Messages.Count
+        body()
+        Application.DoEvents()
+        Return Messages.Skip(first).ToList()
+    End Function
+
     ''' <summary>
     ''' Runs body; the first T that opens is handed to answer. Returns the texts of the message
     ''' boxes closed meanwhile.
