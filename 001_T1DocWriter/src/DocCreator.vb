@@ -143,6 +143,7 @@ Public Class DocCreator
         Variables.dsQueues.Clear()
         Variables.dsPrinters.Clear()
         Variables.dsDBFileSize.Clear()
+        DataSets.dsDBFileSizeTB.Clear()
         Variables.dsFolders.Clear()
         DataSets.dsSelectedEnvironments.Clear()
         DataSets.dsT1Connect.Clear()

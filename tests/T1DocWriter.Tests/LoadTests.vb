@@ -50,7 +50,7 @@ Public Class LoadTests
     Public Sub RefreshReloadsWithoutDoublingRows()
         fx.Run(
             Sub()
-            Dim counts = Function() {dsSuiteEnvs, dsConfigs, dsDatabases, dsDatabasesTB, dsServers, dsRoles, dsCiA, dsValidate, dsDPQueues, dsPrintersTB, dsServerFolders, dsDBInstance, dsDBDatabase}.Select(Function(d) d.Tables(0).Rows.Count).ToArray()
+            Dim counts = Function() {dsSuiteEnvs, dsConfigs, dsDatabases, dsDatabasesTB, dsServers, dsRoles, dsCiA, dsValidate, dsDPQueues, dsPrintersTB, dsServerFolders, dsDBInstance, dsDBDatabase, dsDBFileSizeTB}.Select(Function(d) d.Tables(0).Rows.Count).ToArray()
             Dim before = counts()
             Dim messages = UI.Drive(Of frmSelectEnvironments)(
                 Sub() fx.Main.butRefresh.PerformClick(),
