@@ -15,7 +15,7 @@ xvfb-run -a mono "$runner" tests/T1DocWriterLib.Tests/bin/Debug/net48/T1DocWrite
     tests/T1DocWriter.Tests/bin/Debug/net48/T1DocWriter.Tests.dll -parallel none -noshadow 2>&1 | tee "$out/tests.log"
 total=0; bad=0
 while read -r t e f; do total=$((total + t)); bad=$((bad + e + f)); done < <(
-    sed -nE 's/.*Total: ([0-9]+), Errors: ([0-9]+), Failed: ([0-9]+).*/\1 \2 \3/p' "$out/tests.log" | grep -v "^$")
+    sed -nE 's/.*Total: +([0-9]+), Errors: +([0-9]+), Failed: +([0-9]+).*/\1 \2 \3/p' "$out/tests.log" | grep -v "^$")
 grep -q "TEST EXECUTION SUMMARY" "$out/tests.log" || bad=$((bad + 1))
 echo "$((total - bad)) passed, $bad failed"
 [ "$bad" -eq 0 ]
