@@ -106,6 +106,8 @@ Public Class DocumentTests
             Assert.Equal("Heading3", StyleOf(body, chapter(1) & ".2." & (n + 1) & vbTab & envs(n)))
         Next
         Assert.Equal(Col(dsSuiteEnvs, "SE_Path"), Values(body, "Software"))
+        ' Only the PROD environments have a CiAnywhere entry, so only their tables get its row.
+        Assert.Equal(Enumerable.Repeat("tests/data/CiA/PROD", 3), Values(body, "CiAnywhere"))
         Assert.Equal(Col(dsDBInstance, "ServerName"), Values(body, "Instance"))
         Assert.Equal(Col(dsDBDatabase, "ServerName"), Values(body, "Instance Name"))
         Assert.Subset(New HashSet(Of String)(Values(body, "Database")), New HashSet(Of String)(Col(dsDBDatabase, "database")))

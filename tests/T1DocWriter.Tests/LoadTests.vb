@@ -66,6 +66,9 @@ Public Class LoadTests
                 End Sub)
             Assert.Equal({"No Environment selected."}, messages)
             Assert.Equal(before, counts())
+            ' The cross-product flags follow each configuration's own databases after a reload too.
+            Dim live = dsConfigs.Tables(0).Select("SEC_Suite = 'CES' AND SEC_Env = 'PROD' AND SEC_ConfigName = 'Live'").Single()
+            Assert.True(CBool(live("SEC_CPR_PR")))
             End Sub)
     End Sub
 
