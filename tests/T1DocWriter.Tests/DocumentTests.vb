@@ -71,20 +71,6 @@ Public Class DocumentTests
         Return t.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) r(column).ToString).ToList()
     End Function
 
-    ''' <summary>Runs body with the tables' rows removed, then puts the rows back.</summary>
-    Private Shared Sub WithoutRows(tables As DataTable(), body As Action)
-        Dim copies = tables.Select(Function(t) t.Copy()).ToList()
-        Try
-            For Each t In tables : t.Rows.Clear() : Next
-            body()
-        Finally
-            For i = 0 To tables.Length - 1
-                tables(i).Rows.Clear()
-                For Each r As DataRow In copies(i).Rows : tables(i).ImportRow(r) : Next
-            Next
-        End Try
-    End Sub
-
     ''' <summary>Checks shared by both documents: placeholders, introduction and the data-driven sections.</summary>
     Private Shared Sub CheckCommon(body As W.Body, intro As String, onDates As String, chapter As Integer())
         Dim p = Paras(body)
@@ -191,7 +177,7 @@ Public Class DocumentTests
                 For Each box In {fx.Main.txtConsultant, fx.Main.txtClientName, fx.Main.txtClientCode}
                     Assert.Equal({FormCheck}, Press(activity, Sub() box.Text = ""))
                 Next
-                WithoutRows({dsSuiteEnvs.Tables(0)},
+                UI.WithoutRows({dsSuiteEnvs.Tables(0)},
                     Sub()
                         Assert.Equal(0, fx.Main.gvCodesets.RowCount)
                         Assert.Equal({"Browse for the XML file before generating the document."}, Press(activity))
@@ -205,7 +191,7 @@ Public Class DocumentTests
     Public Sub SectionsWithoutDataAreRemoved()
         fx.Run(
             Sub()
-            WithoutRows({dsT1Connect.Tables(0), dsConfigs.Tables(0), dsECMConfigs.Tables(0)},
+            UI.WithoutRows({dsT1Connect.Tables(0), dsConfigs.Tables(0), dsECMConfigs.Tables(0)},
                 Sub()
                     Dim body = Generate(2, "ACM_A_" & Date.Today.ToString("yyMMdd") & ".docx")
                     Dim p = Paras(body)

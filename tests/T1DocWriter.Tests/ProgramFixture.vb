@@ -94,6 +94,20 @@ Public Module UI
         Return t
     End Function
 
+    ''' <summary>Runs body with the tables' rows removed, then puts the rows back.</summary>
+    Public Sub WithoutRows(tables As DataTable(), body As Action)
+        Dim copies = tables.Select(Function(t) t.Copy()).ToList()
+        Try
+            For Each t In tables : t.Rows.Clear() : Next
+            body()
+        Finally
+            For i = 0 To tables.Length - 1
+                tables(i).Rows.Clear()
+                For Each r As DataRow In copies(i).Rows : tables(i).ImportRow(r) : Next
+            Next
+        End Try
+    End Sub
+
     ''' <summary>Runs body and returns the texts of the message boxes it showed.</summary>
     Public Function Said(body As Action) As List(Of String)
         Dim first As Integer = Messages.Count
@@ -107,7 +121,6 @@ Public Module UI
     ''' boxes closed meanwhile.
     ''' </summary>
     Public Function Drive(Of T As Form)(body As Action, answer As Action(Of T)) As List(Of String)
-        Dim first As Integer = Messages.Count
         Dim seen As Boolean = False
         Dim opener As New Timer With {.Interval = 50}
         AddHandler opener.Tick,
@@ -118,15 +131,18 @@ Public Module UI
                 seen = True
                 answer(f)
             End Sub
-        opener.Start()
-        Try
-            body()
-        Finally
-            opener.Stop()
-            opener.Dispose()
-        End Try
-        Assert.True(seen, GetType(T).Name & " did not open: " & String.Join(" / ", Messages.Skip(first)))
-        Return Messages.Skip(first).ToList()
+        Dim messages = Said(
+            Sub()
+                opener.Start()
+                Try
+                    body()
+                Finally
+                    opener.Stop()
+                    opener.Dispose()
+                End Try
+            End Sub)
+        Assert.True(seen, GetType(T).Name & " did not open: " & String.Join(" / ", messages))
+        Return messages
     End Function
 
     ''' <summary>

@@ -72,28 +72,21 @@ Public Class ServerAndDatabaseTests
     Private Sub CheckServers(names As String(), check As Action)
         fx.Run(
             Sub()
-            Dim servers = dsServers.Tables(0), toDelete = dsServersToDelete.Tables(0), validate = dsValidate.Tables(0)
-            Dim savedServers = servers.Copy(), savedToDelete = toDelete.Copy(), noteCount = validate.Rows.Count
+            Dim servers = dsServers.Tables(0), validate = dsValidate.Tables(0)
+            Dim noteCount = validate.Rows.Count
             Try
-                servers.Clear()
-                toDelete.Clear()
-                For i = 0 To names.Length - 1
-                    Dim r = servers.NewRow()
-                    r("S_ID") = i + 1
-                    r("S_Name") = names(i)
-                    servers.Rows.Add(r)
-                Next
-                ReadEASConfig.subGetComputerSettings()
-                check()
+                UI.WithoutRows({servers, dsServersToDelete.Tables(0)},
+                    Sub()
+                        For i = 0 To names.Length - 1
+                            Dim r = servers.NewRow()
+                            r("S_ID") = i + 1
+                            r("S_Name") = names(i)
+                            servers.Rows.Add(r)
+                        Next
+                        ReadEASConfig.subGetComputerSettings()
+                        check()
+                    End Sub)
             Finally
-                servers.Clear()
-                toDelete.Clear()
-                For Each r As DataRow In savedServers.Rows
-                    servers.ImportRow(r)
-                Next
-                For Each r As DataRow In savedToDelete.Rows
-                    toDelete.ImportRow(r)
-                Next
                 Do While validate.Rows.Count > noteCount
                     validate.Rows.RemoveAt(noteCount)
                 Loop

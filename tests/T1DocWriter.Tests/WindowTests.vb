@@ -164,14 +164,11 @@ Public Class WindowTests
                             "POP3 Port=995", "IMAP Host=imap.example.com", "IMAP Port=993", "Secure Channel - Receive=SSL/TLS", "Use Authentication - Receive=Y"}, Props(p.gvConfigProperties)))
                 End Sub)
             ' With no series environment loaded the button only says so; the rows are put back after.
-            Dim saved = dsCiA.Tables(0).Copy()
-            Try
-                dsCiA.Tables(0).Clear()
-                Assert.Equal({"CiAnywhere is not installed."}, UI.Said(Sub() fx.Main.butCiA.PerformClick()))
-                Assert.Empty(Application.OpenForms.OfType(Of frmCiAnywhere))
-            Finally
-                dsCiA.Tables(0).Merge(saved)
-            End Try
+            UI.WithoutRows({dsCiA.Tables(0)},
+                Sub()
+                    Assert.Equal({"CiAnywhere is not installed."}, UI.Said(Sub() fx.Main.butCiA.PerformClick()))
+                    Assert.Empty(Application.OpenForms.OfType(Of frmCiAnywhere))
+                End Sub)
         End Sub)
     End Sub
 
