@@ -86,7 +86,7 @@ namespace DevExpress.XtraEditors
         public object EditValue { get => Image; set => Image = value as Image; }
     }
 
-    // A read-only box showing the checked values; clicking it drops a menu of check items.
+    // A read-only box showing the checked items' descriptions; clicking it drops a menu of check items.
     public class CheckedComboBoxEdit : TextBox
     {
         object value;
@@ -105,10 +105,12 @@ namespace DevExpress.XtraEditors
             set
             {
                 if (Equals(this.value, value)) return;
-                this.value = value; Text = Convert.ToString(value);
+                this.value = value; ShowChecked();
                 if (!Properties.Initializing) EditValueChanged?.Invoke(this, EventArgs.Empty);
             }
         }
+        void ShowChecked() => Text = string.Join(", ", Properties.Items.Where(i => i.CheckState == CheckState.Checked).Select(i => i.Description));
+        protected override void OnCreateControl() { base.OnCreateControl(); ShowChecked(); }
         protected override void OnClick(EventArgs e)
         {
             base.OnClick(e);

@@ -154,6 +154,7 @@ namespace DevExpress.XtraGrid.Views.Grid
                 // A ticked check box goes to the DataRow at once.
                 g.CellContentClick += (s, e) => { if (g.IsCurrentCellInEditMode) g.EndEdit(); };
                 g.CellValueChanged += (s, e) => bs?.EndEdit();
+                g.SizeChanged += (s, e) => CapWidths();
             }
         }
 
@@ -188,6 +189,20 @@ namespace DevExpress.XtraGrid.Views.Grid
                 g.Columns.Add(col);
             }
             g.DataSource = bs;
+            CapWidths();
+        }
+
+        // A column with MaxWidth stops there; the fill columns share the rest by their weights.
+        void CapWidths()
+        {
+            var capped = gc.Grid.Columns.Cast<DataGridViewColumn>().Where(col => ((GridColumn)col.Tag).MaxWidth > 0).ToList();
+            capped.ForEach(col => col.AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill);
+            DataGridViewColumn wide;
+            while ((wide = capped.FirstOrDefault(col => col.AutoSizeMode == DataGridViewAutoSizeColumnMode.Fill && col.Width > ((GridColumn)col.Tag).MaxWidth)) != null)
+            {
+                wide.Width = ((GridColumn)wide.Tag).MaxWidth;
+                wide.AutoSizeMode = DataGridViewAutoSizeColumnMode.None;
+            }
         }
 
         public int RowCount => dv?.Count ?? 0;
