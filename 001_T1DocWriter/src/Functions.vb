@@ -198,6 +198,8 @@ Module Functions
             Else
                 ' This finds the TB database whose instance and login the checks below compare
                 ' against. If several rows match, the last one is used.
+                vPR = ""
+                vP1 = ""
                 For Each row As DataRow In DataSets.dsDatabases.Tables(0).Rows
                     If CInt(row2.Item("SEC_ID").ToString.ToUpper) = CInt(row.Item("DB_CONF_ID").ToString.ToUpper) Then
                         If row.Item("DB_SystemID").ToString.ToUpper = "TB" Then
@@ -1724,7 +1726,7 @@ Module Functions
 
         Dim vFirstRow As Boolean = True
         Dim lRowCount As Integer
-        lRowCount = lDataset.Tables(0).Rows.Count
+        lRowCount = lDataset.Tables(0).Rows.Cast(Of DataRow).Count(Function(r) Not r.Item("Value").ToString.ToUpper = "ACCESS DENIED")
 
         Dim lRow As Integer = 0
         Dim lCount As Integer = lRowCount - 1
@@ -2118,6 +2120,7 @@ Module Functions
             For Each row As DataRow In DataSets.dsSuiteEnvs.Tables(0).Rows
                 ' MAPI takes addresses from the directory. SMTP names the relay server and, when
                 ' set, the relay user.
+                vReceive = ""
                 If row.Item("SE_MailTransport").ToString.ToUpper = "MAPI" Then
                     vReceive = "As defined in Active Directory"
                 ElseIf row.Item("SE_MailTransport").ToString.ToUpper = "SMTP" Then
@@ -2163,6 +2166,7 @@ Module Functions
             For Each row As DataRow In DataSets.dsSuiteEnvs.Tables(0).Rows
                 ' For DP server mail, MAPI rows say it is not supported. SMTP rows show the relay
                 ' server and user as for client mail.
+                vReceive = ""
                 If row.Item("SE_DPMailTransport").ToString.ToUpper = "MAPI" Then
                     vReceive = "MAPI is not supported for emails via the DP Server"
                 ElseIf row.Item("SE_DPMailTransport").ToString.ToUpper = "SMTP" Then
@@ -2598,6 +2602,9 @@ Module Functions
                         ' The table count is checked first so the rendering URL query runs only
                         ' where its table exists. The rendering location query runs for every such
                         ' database.
+                        dsTableExists.Clear()
+                        dsRender1.Clear()
+                        dsRender2.Clear()
                         subLoadDataSet(sqlECMTableExist, dsTableExists, strSQL, gDBType)
                         For Each row3 As DataRow In dsTableExists.Tables(0).Rows
                             vTableCount = CInt(row3.Item("tableCount").ToString)

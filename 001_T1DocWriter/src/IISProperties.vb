@@ -63,9 +63,8 @@ Public Class IISProperties
         Dim allExpectedValues As Boolean = True
         If e.Column.FieldName = "PropertyValue" Then
             If Convert.ToString(e.Column.View.GetRowCellValue(e.RowHandle, "PropertyName")) = "IisApplicationPoolQueueLength" Then
-                ' Convert.ToInt16 throws on empty or non-numeric text and on numbers outside
-                ' -32768 to 32767.
-                If Convert.ToInt16(e.Column.View.GetRowCellValue(e.RowHandle, "PropertyValue")) <> 10000 Then
+                ' Convert.ToInt32 throws on empty or non-numeric text; IIS allows lengths up to 65535.
+                If Convert.ToInt32(e.Column.View.GetRowCellValue(e.RowHandle, "PropertyValue")) <> 10000 Then
                     e.Appearance.BackColor = Color.LightSalmon
                     allExpectedValues = False
                 End If

@@ -304,7 +304,7 @@ Module ReadEASConfig
                 'Add to the Envs table so that the Combo boxes load correctly
                 gVarCiAEnvCount = gVarCiAEnvCount + 1
                 drEnv = dsCiA.Tables(0).NewRow
-                drEnv("ANY_ID") = gVarSuiteEnvCount
+                drEnv("ANY_ID") = gVarCiAEnvCount
                 drEnv("ANY_Env") = varEnv
                 drEnv("ANY_Path") = varPath
                 ' funGetDefaultSuite reloads the file named in fileXMLIn, so subloadDocument must
@@ -517,6 +517,7 @@ Module ReadEASConfig
         lPowerShell.Commands = lCmd
 
         lInvokeResults = lPowerShell.Invoke()
+        lPowerShell.Dispose()
 
 
         ' Test-Connection with -Quiet returns one Boolean, which converts to "True" or "False". If

@@ -298,7 +298,7 @@ Module Validation
 
                     Select Case DR2("SR_Role").ToString
                         Case "DP", "Ci2DP"
-                            If DR2("SR_Role").ToString.ToUpper = "ECM" Then
+                            If DR2("SR_Suite").ToString.ToUpper = "ECM" Then
                                 If (MinCores < gDPCPU_ECM) Then
                                     MinCores = gDPCPU_ECM
                                 End If
@@ -353,7 +353,7 @@ Module Validation
                 If (CInt(DR("S_ID").ToString) = CInt(DR2("SR_S_ID").ToString)) Then
                     Select Case DR2("SR_Role").ToString
                         Case "DP", "Ci2DP"
-                            If DR2("SR_Role").ToString.ToUpper = "ECM" Then
+                            If DR2("SR_Suite").ToString.ToUpper = "ECM" Then
                                 If (MinRAM < gDPRAM_ECM) Then
                                     MinRAM = gDPRAM_ECM
                                 End If

@@ -47,7 +47,7 @@ Partial Class frmDPQueues
         Me.gvDPQueues.OptionsCustomization.AllowFilter = False
         Me.gvDPQueues.OptionsSelection.EnableAppearanceFocusedCell = False
         Me.gvDPQueues.OptionsView.EnableAppearanceEvenRow = True
-        Me.gvDPQueues.OptionsView.ShowFilterPanelMode = DevExpress.XtraGrid.Views.Base.ShowFilterPanelMode.NeverVisible
+        Me.gvDPQueues.OptionsView.ShowFilterPanelMode = DevExpress.XtraGrid.Views.Base.ShowFilterPanelMode.Never
         Me.gvDPQueues.OptionsView.ShowGroupPanel = False
         '
         'gcDPQueue

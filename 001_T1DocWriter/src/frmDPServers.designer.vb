@@ -50,7 +50,7 @@ Partial Class frmDPServers
         Me.gvDPServer.OptionsCustomization.AllowFilter = False
         Me.gvDPServer.OptionsSelection.EnableAppearanceFocusedCell = False
         Me.gvDPServer.OptionsView.EnableAppearanceEvenRow = True
-        Me.gvDPServer.OptionsView.ShowFilterPanelMode = DevExpress.XtraGrid.Views.Base.ShowFilterPanelMode.NeverVisible
+        Me.gvDPServer.OptionsView.ShowFilterPanelMode = DevExpress.XtraGrid.Views.Base.ShowFilterPanelMode.Never
         Me.gvDPServer.OptionsView.ShowGroupPanel = False
         '
         'gcServer

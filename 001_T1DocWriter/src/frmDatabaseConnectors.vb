@@ -29,9 +29,9 @@ Public Class frmDatabaseConnectors
         For Each xRow As DataRow In dsDatabases.Tables(0).Rows
             If CInt(xRow("DB_CONF_ID").ToString) = gSelectedConfig Then
                 If xRow("DB_SystemID").ToString = "A1" Then
-                    ' An A1 row on the same database name as TB is skipped, so archive details are
-                    ' set only for a separate database.
-                    If xRow("DB_Name").ToString <> gTBDBDatabase Then
+                    ' An A1 row on the same database, instance and login as TB is skipped, as in the
+                    ' load handler, so archive details are set whenever the archive button shows.
+                    If xRow("DB_Name").ToString <> gTBDBDatabase Or xRow("DB_Instance").ToString <> gTBInstance Or xRow("DB_Login").ToString <> gTBDBLogin Then
                         gA1Instance = xRow("DB_Instance").ToString
                         gA1DBLogin = xRow("DB_Login").ToString
                         gA1DBPassword = xRow("DB_Password").ToString

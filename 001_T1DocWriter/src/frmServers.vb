@@ -3,13 +3,13 @@ Imports DevExpress.XtraGrid.Views.Grid
 Public Class frmServers
     Private Sub butInstances_Click(sender As Object, e As EventArgs) Handles butInstances.Click
         ' Reads the field "S_Name"; gSelectedServer is set before the dialog opens.
-        gSelectedServer = gvServers.GetRowCellValue(gvServers.FocusedRowHandle, "S_Name").ToString
+        gSelectedServer = Convert.ToString(gvServers.GetRowCellValue(gvServers.FocusedRowHandle, "S_Name"))
         Dim frm As New ServerProperties
         frm.ShowDialog()
     End Sub
 
     Private Sub butRoles_Click(sender As Object, e As EventArgs) Handles butRoles.Click
-        gSelectedServer = gvServers.GetRowCellValue(gvServers.FocusedRowHandle, "S_Name").ToString
+        gSelectedServer = Convert.ToString(gvServers.GetRowCellValue(gvServers.FocusedRowHandle, "S_Name"))
         Dim frm As New frmRoles
         frm.ShowDialog()
     End Sub

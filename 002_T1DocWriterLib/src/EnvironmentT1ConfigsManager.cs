@@ -241,8 +241,7 @@ namespace T1DocWriterLib
                 foreach (var systemIdElement in systemIdList)
                 {
                     // Any failure while reading a system id is rethrown with the configuration and
-                    // system id in the message. A system id with no name attribute throws again
-                    // inside the catch, with a NullReferenceException and no context.
+                    // system id in the message; a system id with no name attribute shows it empty.
                     try
                     {
                         databaseConfigurationSettingsDatabase = GetDatabaseConfigurationSettingsDatabase(systemIdElement.Attribute("name").Value, systemIdElement);
@@ -253,7 +252,7 @@ namespace T1DocWriterLib
                     }
                     catch (Exception ex)
                     {
-                        throw new ApplicationException(string.Format("Configuration {0} - {1} is invalid", databaseConfigurationSettings.Id, systemIdElement.Attribute("name").Value), ex);
+                        throw new ApplicationException(string.Format("Configuration {0} - {1} is invalid", databaseConfigurationSettings.Id, systemIdElement.Attribute("name")?.Value), ex);
                     }
                 }
             }

@@ -83,7 +83,7 @@ namespace DevExpress.XtraGrid.Columns
 
 namespace DevExpress.XtraGrid.Views.Base
 {
-    public enum ShowFilterPanelMode { Never, NeverVisible }
+    public enum ShowFilterPanelMode { Never }
 
     public class BaseView : Component, ISupportInitialize
     {

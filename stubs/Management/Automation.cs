@@ -35,10 +35,11 @@ namespace System.Management.Automation
         public PSCommand AddParameter(string parameterName) => AddParameter(parameterName, true);
     }
 
-    public sealed class PowerShell
+    public sealed class PowerShell : IDisposable
     {
         public static PowerShell Create() => new PowerShell();
         public PSCommand Commands { get; set; } = new PSCommand();
+        public void Dispose() { }
 
         public Collection<PSObject> Invoke()
         {

@@ -36,6 +36,8 @@ Public Class LoadTests
             Assert.Contains(dsServers.Tables(0).Rows.Cast(Of DataRow), Function(r) r("S_Name").ToString = "localhost")
             Assert.DoesNotContain(dsServers.Tables(0).Rows.Cast(Of DataRow), Function(r) r("S_Name").ToString = "nosuchserver.invalid")
             Assert.Equal("http://localhost/CiA/PROD/", dsCiA.Tables(0).Rows(0)("ANY_URL"))
+            ' Series rows are numbered by their own counter, not the suite environments'.
+            Assert.Equal(gVarCiAEnvCount, CInt(dsCiA.Tables(0).Rows(0)("ANY_ID")))
             ' The database steps read the SQL Server stand-in.
             Assert.NotEmpty(dsDBInstance.Tables(0).Rows)
             Assert.NotEmpty(dsPrintersTB.Tables(0).Rows)
@@ -81,6 +83,23 @@ Public Class LoadTests
                     Assert.Equal(dsValidate.Tables(0).Rows.Count, f.gvValidate.RowCount)
                     Dim notes = dsValidate.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) r("V_Description").ToString).ToList()
                     Assert.NotEmpty(notes)
+                End Sub)
+            ' A DP role in the ECM suite needs the ECM minimums: a 2-core, 8 GB server with only that role is short of both.
+            Dim ecmRoles = dsRoles.Tables(0).Copy().Select("SR_Suite = 'ECM'")
+            Dim server = dsServers.Tables(0).Select("S_Name = 'localhost'").Single()
+            Dim cores = server("S_CPUCount"), ram = server("S_RAM")
+            UI.WithoutRows({dsValidate.Tables(0), dsRoles.Tables(0)},
+                Sub()
+                    For Each r In ecmRoles : dsRoles.Tables(0).ImportRow(r) : Next
+                    Try
+                        server("S_CPUCount") = 2 : server("S_RAM") = 8
+                        Validation.subValidateAll()
+                    Finally
+                        server("S_CPUCount") = cores : server("S_RAM") = ram
+                    End Try
+                    Dim notes = dsValidate.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) r("V_Description").ToString).ToList()
+                    Assert.Contains("The Server localhost has only 2 CPU Cores. The minimum requirement for the Roles on this server is 6 CPU Cores.", notes)
+                    Assert.Contains("The Server localhost has only 8GB RAM. The minimum requirement for the Roles on this server is 12GB RAM.", notes)
                 End Sub)
             End Sub)
     End Sub

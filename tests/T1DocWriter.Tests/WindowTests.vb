@@ -124,6 +124,17 @@ Public Class WindowTests
                             UI.Open(Of frmServerFolders)(Sub() d.butServerFolders.PerformClick(),
                                 Sub(f) Assert.Equal({"CUSTOM", "DATA", "EXPORT", "REPORTS", "SYSTEM", "TEMP", "WORK"}, Rows(f.gvServerFolders, "SF_DirCode")))
                         End Sub)
+                    ' An archive with the TB database's name but on another instance is still shown as the archive.
+                    Dim a1 = dsDatabases.Tables(0).Select("DB_Suite = 'CES' AND DB_Env = 'PROD' AND DB_ConfigName = 'Live' AND DB_SystemID = 'A1'").Single()
+                    Dim arc = dsDBDatabase.Tables(0).Select("database = 'T1ARC'")(0)
+                    Try
+                        a1("DB_Name") = "T1PROD" : a1("DB_Instance") = "localhost,1433" : arc("database") = "T1PROD" : arc("InstanceOrAlias") = "localhost,1433"
+                        UI.Open(Of frmDatabaseConnectors)(Sub() fc.butDataConnectors.PerformClick(),
+                            Sub(d) UI.Open(Of ArcDatabaseProperties)(Sub() d.butArchiving.PerformClick(),
+                                Sub(f) Assert.Equal({"Instance Name=localhost,1433", "Database=T1PROD"}, Props(f.gvArcDatabaseProperties).Take(2))))
+                    Finally
+                        a1("DB_Name") = "T1ARC" : a1("DB_Instance") = "localhost" : arc("database") = "T1ARC" : arc("InstanceOrAlias") = "localhost"
+                    End Try
                 End Sub)
         End Sub))
     End Sub
@@ -143,6 +154,13 @@ Public Class WindowTests
                         Sub(r) Assert.Equal({"DP CES PROD", "NTier CES PROD", "DP CES TEST", "NTier CES TEST", "DP PR PROD", "DP ECM PROD", "CiAnywhereWeb  PROD"},
                             Rows(r.gvRoles, "SR_Role", "SR_Suite", "SR_Env")))
                 End Sub)
+            ' With every server removed as unreachable the grid is empty, and both buttons open empty windows.
+            UI.WithoutRows({dsServers.Tables(0)},
+                Sub() UI.Open(Of frmServers)(Sub() fx.Main.butServers.PerformClick(),
+                    Sub(f)
+                        UI.Open(Of ServerProperties)(Sub() f.butInstances.PerformClick(), Sub(p) Assert.Equal(0, p.gvServerProperties.RowCount))
+                        UI.Open(Of frmRoles)(Sub() f.butRoles.PerformClick(), Sub(r) Assert.Equal(0, r.gvRoles.RowCount))
+                    End Sub))
         End Sub)
     End Sub
 
@@ -261,10 +279,18 @@ Public Class WindowTests
             Finally
                 t1prod("recovery") = "FULL" : t1prod("snapshot") = "True" : t1arc("compat") = "130"
             End Try
-            ' IIS: only the queue length (1000, not 10000) differs from the expected settings.
-            UI.Open(Of frmCiAnywhere)(Sub() fx.Main.butCiA.PerformClick(),
-                Sub(f) UI.Open(Of IISProperties)(Sub() f.butIISSettings.PerformClick(),
-                    Sub(p) Assert.Equal({"IisApplicationPoolQueueLength: LightSalmon"}, Highlights(p.gcIISProperties, p.gvIISProperties))))
+            ' IIS: only the queue length (1000, not 10000) differs from the expected settings; IIS allows up to 65535.
+            Dim iis = dsIISSettings.Tables(0).Rows(0)
+            Try
+                For Each length In {"1000", "40000"}
+                    iis("I_PoolQueueLength") = length
+                    UI.Open(Of frmCiAnywhere)(Sub() fx.Main.butCiA.PerformClick(),
+                        Sub(f) UI.Open(Of IISProperties)(Sub() f.butIISSettings.PerformClick(),
+                            Sub(p) Assert.Equal({"IisApplicationPoolQueueLength: LightSalmon"}, Highlights(p.gcIISProperties, p.gvIISProperties))))
+                Next
+            Finally
+                iis("I_PoolQueueLength") = "1000"
+            End Try
         End Sub)
     End Sub
 End Class
