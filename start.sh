@@ -4,8 +4,8 @@
 # stand-in.
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
-dotnet build 001_T1DocWriter/src/T1DocWriter.vbproj -nologo -v q || exit 1
+dotnet build T1DocWriter/T1DocWriter.vbproj -nologo -v q || exit 1
 bash stubs/SqlServer/sqlserver.sh start tests/data/sqlserver-seed.sql || exit 1
 trap 'bash stubs/SqlServer/sqlserver.sh stop' EXIT
-exe=001_T1DocWriter/src/bin/Debug/net48/T1DocWriter.exe
+exe=T1DocWriter/bin/Debug/net48/T1DocWriter.exe
 if [ -n "${DISPLAY:-}" ]; then mono "$exe"; else xvfb-run -a mono "$exe"; fi
