@@ -17,7 +17,7 @@ Public Class ArcDatabaseProperties
         dsProperties.Clear()
         gcArcDatabaseProperties.DataSource = dsProperties.Tables(0)
 
-        Dim lDBName As String = ""
+        Dim lFileName As String = ""
         Dim drA1DBConfig As DataRow
         Dim dtA1DBFiles As DataTable = dsDBFileSizeTB.Tables(0)
 
@@ -34,11 +34,11 @@ Public Class ArcDatabaseProperties
                         ' repeated file row is listed once.
                         For Each drA1DBF As DataRow In dtA1DBFiles.DefaultView.ToTable(True, "DBF_Database", "DBF_Name", "DBF_Type", "DBF_Size", "DBF_FileID").Rows
                             If drA1DBF("DBF_Database").ToString.ToUpper = gA1DBDatabase.ToUpper Then
-                                lDBName = drA1DBF("DBF_Name").ToString
+                                lFileName = drA1DBF("DBF_Name").ToString
                                 ' This keeps the text after the last backslash, e.g.
                                 ' "D:\Data\A1.mdf" gives "A1.mdf". A name with no backslash is
                                 ' kept whole.
-                                subAddProperties(String.Format("Database File Size ({0})", drA1DBF("DBF_FileID")), String.Format("{0} ({1}) - {2} MB", lDBName.Substring(lDBName.LastIndexOf("\") + 1), drA1DBF("DBF_Type"), drA1DBF("DBF_Size")), "S")
+                                subAddProperties(String.Format("Database File Size ({0})", drA1DBF("DBF_FileID")), String.Format("{0} ({1}) - {2} MB", lFileName.Substring(lFileName.LastIndexOf("\") + 1), drA1DBF("DBF_Type"), drA1DBF("DBF_Size")), "S")
                             End If
                         Next
                         subAddProperties("Compatibility", dr("compat").ToString, "S")
@@ -71,7 +71,7 @@ Public Class ArcDatabaseProperties
         gcArcDatabaseProperties.Refresh()
     End Sub
 
-    Private Sub InstanceProperties_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub ArcDatabaseProperties_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.Text = "Database Properties - " & gA1DBDatabase
         subProperties()
     End Sub

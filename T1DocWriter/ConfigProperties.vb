@@ -34,50 +34,50 @@ Public Class ConfigProperties
 		gcConfigProperties.DataSource = DataSets.dsProperties.Tables(0)
 
 		' Each row whose ID matches adds a full set of properties, and the last match sets cEnv.
-		For Each saRow As DataRow In DataSets.dsConfigs.Tables(0).Rows
-			If CInt(saRow("SEC_ID")) = gSelectedConfig Then
+		For Each drConfig As DataRow In DataSets.dsConfigs.Tables(0).Rows
+			If CInt(drConfig("SEC_ID")) = gSelectedConfig Then
 
 
-				cEnv = saRow("SEC_Env").ToString
+				cEnv = drConfig("SEC_Env").ToString
 
 
-				subAddProperties("Configuration Name", saRow("SEC_ConfigName").ToString, "S")
-				subAddProperties("Has Multiple Databases", saRow("SEC_HasMultipleDBs").ToString, "B")
-				subAddProperties("Show Domain Combo", saRow("SEC_ShowDomainCombo").ToString, "B")
-				subAddProperties("Schema Version Check Mode", saRow("SEC_SchemaVersionCheckMode").ToString, "S")
-				subAddProperties("Allow DB Utilities Auto Logon", saRow("SEC_AllowDBUtilitiesAutoLogon").ToString, "B")
+				subAddProperties("Configuration Name", drConfig("SEC_ConfigName").ToString, "S")
+				subAddProperties("Has Multiple Databases", drConfig("SEC_HasMultipleDBs").ToString, "B")
+				subAddProperties("Show Domain Combo", drConfig("SEC_ShowDomainCombo").ToString, "B")
+				subAddProperties("Schema Version Check Mode", drConfig("SEC_SchemaVersionCheckMode").ToString, "S")
+				subAddProperties("Allow DB Utilities Auto Logon", drConfig("SEC_AllowDBUtilitiesAutoLogon").ToString, "B")
 
-				If gIsCPR Then subAddProperties("CPR Product Set", saRow("SEC_ProductSet").ToString, "S")
-				subAddProperties("N-Tier", saRow("SEC_NTier").ToString, "B")
+				If gIsCPR Then subAddProperties("CPR Product Set", drConfig("SEC_ProductSet").ToString, "S")
+				subAddProperties("N-Tier", drConfig("SEC_NTier").ToString, "B")
 				' The URL row appears only when the N-Tier flag is true.
-				If CBool(saRow("SEC_NTier").ToString) Then subAddProperties("N-Tier URL", saRow("SEC_NTierURL").ToString, "S")
+				If CBool(drConfig("SEC_NTier").ToString) Then subAddProperties("N-Tier URL", drConfig("SEC_NTierURL").ToString, "S")
 				' The flag for the suite that is already selected is left out.
-				If gSelectedSuiteName <> "CES" Then subAddProperties("CPR CES", saRow("SEC_CPR_CES").ToString, "B")
-				If gSelectedSuiteName <> "PR" Then subAddProperties("CPR PR", saRow("SEC_CPR_PR").ToString, "B")
-				If gSelectedSuiteName <> "ECR" Then subAddProperties("CPR ECR", saRow("SEC_CPR_ECR").ToString, "B")
+				If gSelectedSuiteName <> "CES" Then subAddProperties("CPR CES", drConfig("SEC_CPR_CES").ToString, "B")
+				If gSelectedSuiteName <> "PR" Then subAddProperties("CPR PR", drConfig("SEC_CPR_PR").ToString, "B")
+				If gSelectedSuiteName <> "ECR" Then subAddProperties("CPR ECR", drConfig("SEC_CPR_ECR").ToString, "B")
 
-				If saRow("SEC_CiAURL").ToString.Length > 0 Then
-					subAddProperties("CiAnywhere URL", saRow("SEC_CiAURL").ToString, "S")
+				If drConfig("SEC_CiAURL").ToString.Length > 0 Then
+					subAddProperties("CiAnywhere URL", drConfig("SEC_CiAURL").ToString, "S")
 				End If
 
 			End If
 		Next
 
-		For Each saRow As DataRow In DataSets.dsECMConfigs.Tables(0).Rows
-			If CInt(saRow("ECM_CONF_ID")) = gSelectedConfig Then
-				subAddProperties("DAS Server Password", saRow("ECM_DASServerPassword").ToString, "S")
-				subAddProperties("DAS Server URL", saRow("ECM_DASServerURL").ToString, "S")
-				subAddProperties("ECM Proxy Home", saRow("ECM_ECMProxyHome").ToString, "S")
-				subAddProperties("Zope Home", saRow("ECM_ECMZopeHome").ToString, "S")
-				subAddProperties("Zope Service Account", saRow("ECM_ECMZopeServiceUser").ToString, "S")
-				subAddProperties("URL for Master Spelling Server", saRow("ECM_URLForMasterSpellingServer").ToString, "S")
-				subAddProperties("Network server Drive", saRow("ECM_NetworkServerDrive").ToString, "S")
+		For Each drConfig As DataRow In DataSets.dsECMConfigs.Tables(0).Rows
+			If CInt(drConfig("ECM_CONF_ID")) = gSelectedConfig Then
+				subAddProperties("DAS Server Password", drConfig("ECM_DASServerPassword").ToString, "S")
+				subAddProperties("DAS Server URL", drConfig("ECM_DASServerURL").ToString, "S")
+				subAddProperties("ECM Proxy Home", drConfig("ECM_ECMProxyHome").ToString, "S")
+				subAddProperties("Zope Home", drConfig("ECM_ECMZopeHome").ToString, "S")
+				subAddProperties("Zope Service Account", drConfig("ECM_ECMZopeServiceUser").ToString, "S")
+				subAddProperties("URL for Master Spelling Server", drConfig("ECM_URLForMasterSpellingServer").ToString, "S")
+				subAddProperties("Network server Drive", drConfig("ECM_NetworkServerDrive").ToString, "S")
 
 				' An empty rendering URL is skipped, but the locale row is always added.
-				If saRow("ECM_RenderingURL").ToString <> "" Then
-					subAddProperties("ECM Rendering URL", saRow("ECM_RenderingURL").ToString, "S")
+				If drConfig("ECM_RenderingURL").ToString <> "" Then
+					subAddProperties("ECM Rendering URL", drConfig("ECM_RenderingURL").ToString, "S")
 				End If
-				subAddProperties("ECM Rendering Locale", saRow("ECM_TempRenderingLocation").ToString, "S")
+				subAddProperties("ECM Rendering Locale", drConfig("ECM_TempRenderingLocation").ToString, "S")
 
 			End If
 		Next
@@ -86,16 +86,16 @@ Public Class ConfigProperties
 
 	Private Sub subAddProperties(ByRef lPropertyName As String, ByRef lPropertyValue As String, ByRef lPropertyType As String)
 
-		Dim emoRow As DataRow = DataSets.dsProperties.Tables(0).NewRow
-		emoRow("PropertyName") = lPropertyName
+		Dim drProperty As DataRow = DataSets.dsProperties.Tables(0).NewRow
+		drProperty("PropertyName") = lPropertyName
 		' "B" values must convert with CBool, and are stored as Boolean so the draw handler can
 		' read them with Convert.ToBoolean.
 		If lPropertyType = "B" Then
-			emoRow("PropertyValue") = CBool(lPropertyValue)
+			drProperty("PropertyValue") = CBool(lPropertyValue)
 		Else
-			emoRow("PropertyValue") = lPropertyValue
+			drProperty("PropertyValue") = lPropertyValue
 		End If
-		DataSets.dsProperties.Tables(0).Rows.Add(emoRow)
+		DataSets.dsProperties.Tables(0).Rows.Add(drProperty)
 
 		Me.gcConfigProperties.Refresh()
 

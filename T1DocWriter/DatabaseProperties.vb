@@ -10,7 +10,7 @@ Public Class DatabaseProperties
 
         gcDatabaseProperties.DataSource = dsProperties.Tables(0)
 
-        Dim lDBFsize As String = ""
+        Dim lFileName As String = ""
 
         '-- this is needed for DBF size info
         Dim dtDBF As DataTable = dsDBFileSizeTB.Tables(0)
@@ -32,11 +32,11 @@ Public Class DatabaseProperties
                         '-- Database File size
                         For Each rowDBF As DataRow In dtDBF.DefaultView.ToTable(True, "DBF_Database", "DBF_Name", "DBF_Type", "DBF_Size", "DBF_FileID").Rows
                             If rowDBF("DBF_Database").ToString().ToUpper() = gTBDBDatabase.ToUpper() Then
-                                lDBFsize = rowDBF("DBF_Name").ToString()
+                                lFileName = rowDBF("DBF_Name").ToString()
                                 ' Keeps only the file name after the last backslash, e.g.
                                 ' "D:\Data\db.mdf" gives "db.mdf"; with no backslash LastIndexOf
                                 ' is -1 and the whole name is kept.
-                                subAddProperties($"Database File Size ({rowDBF("DBF_FileID")})", $"{lDBFsize.Substring(lDBFsize.LastIndexOf("\") + 1)} ({rowDBF("DBF_Type")}) - {rowDBF("DBF_Size")} MB", "S")
+                                subAddProperties($"Database File Size ({rowDBF("DBF_FileID")})", $"{lFileName.Substring(lFileName.LastIndexOf("\") + 1)} ({rowDBF("DBF_Type")}) - {rowDBF("DBF_Size")} MB", "S")
                             End If
                         Next
 
@@ -91,7 +91,7 @@ Public Class DatabaseProperties
         gcDatabaseProperties.Refresh()
     End Sub
 
-    Private Sub InstanceProperties_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub DatabaseProperties_Load(sender As Object, e As EventArgs) Handles Me.Load
         Me.Text = "Database Properties - " & gTBDBDatabase
         '-- get the properties
         subProperties()

@@ -204,8 +204,8 @@ Public Class DocCreator
         dtDomains.Columns.Add("Value", GetType(String))
         dd.Tables.Add(dtDomains)
 
-        Dim tabServers As DataTable = DataSets.dsSuiteEnvs.Tables(0)
-        For Each dr As DataRow In tabServers.DefaultView.ToTable(True, "SE_DPDomain").Rows
+        Dim tabEnvs As DataTable = DataSets.dsSuiteEnvs.Tables(0)
+        For Each dr As DataRow In tabEnvs.DefaultView.ToTable(True, "SE_DPDomain").Rows
             Dim daRow As DataRow = dd.Tables(0).NewRow
             daRow("Value") = dr("SE_DPDomain").ToString
             dd.Tables(0).Rows.Add(daRow)
@@ -218,9 +218,9 @@ Public Class DocCreator
     ''' </summary>
     Private Sub subSetEnvironmentVar()
         Dim dd As New DataSet()
-        Dim dtDomains As New DataTable("Environments")
-        dtDomains.Columns.Add("Value", GetType(String))
-        dd.Tables.Add(dtDomains)
+        Dim dtEnvironments As New DataTable("Environments")
+        dtEnvironments.Columns.Add("Value", GetType(String))
+        dd.Tables.Add(dtEnvironments)
 
         Dim tabenvs As DataTable = DataSets.dsSuiteEnvs.Tables(0)
         For Each dr As DataRow In tabenvs.DefaultView.ToTable(True, "SE_Env").Rows
@@ -233,12 +233,12 @@ Public Class DocCreator
     End Sub
     Private Sub subSetDPUserVar()
         Dim dd As New DataSet()
-        Dim dtDomains As New DataTable("UniqueValues")
-        dtDomains.Columns.Add("Value", GetType(String))
-        dd.Tables.Add(dtDomains)
+        Dim dtValues As New DataTable("UniqueValues")
+        dtValues.Columns.Add("Value", GetType(String))
+        dd.Tables.Add(dtValues)
 
-        Dim tabServers As DataTable = DataSets.dsDPQueues.Tables(0)
-        For Each dr As DataRow In tabServers.DefaultView.ToTable(True, "DP_Service_Account").Rows
+        Dim tabQueues As DataTable = DataSets.dsDPQueues.Tables(0)
+        For Each dr As DataRow In tabQueues.DefaultView.ToTable(True, "DP_Service_Account").Rows
             Dim daRow As DataRow = dd.Tables(0).NewRow
             daRow("Value") = dr("DP_Service_Account").ToString
             dd.Tables(0).Rows.Add(daRow)
@@ -247,12 +247,12 @@ Public Class DocCreator
     End Sub
     Private Sub subSetDPList()
         Dim dd As New DataSet()
-        Dim dtDomains As New DataTable("UniqueValues")
-        dtDomains.Columns.Add("Value", GetType(String))
-        dd.Tables.Add(dtDomains)
+        Dim dtValues As New DataTable("UniqueValues")
+        dtValues.Columns.Add("Value", GetType(String))
+        dd.Tables.Add(dtValues)
 
-        Dim tabServers As DataTable = DataSets.dsDPQueues.Tables(0)
-        For Each dr As DataRow In tabServers.DefaultView.ToTable(True, "DP_Server").Rows
+        Dim tabQueues As DataTable = DataSets.dsDPQueues.Tables(0)
+        For Each dr As DataRow In tabQueues.DefaultView.ToTable(True, "DP_Server").Rows
             Dim daRow As DataRow = dd.Tables(0).NewRow
             daRow("Value") = dr("DP_Server").ToString
             dd.Tables(0).Rows.Add(daRow)
@@ -261,9 +261,9 @@ Public Class DocCreator
     End Sub
     Private Sub subSetServerOSList()
         Dim dd As New DataSet()
-        Dim dtDomains As New DataTable("UniqueValues")
-        dtDomains.Columns.Add("Value", GetType(String))
-        dd.Tables.Add(dtDomains)
+        Dim dtValues As New DataTable("UniqueValues")
+        dtValues.Columns.Add("Value", GetType(String))
+        dd.Tables.Add(dtValues)
 
         Dim tabServers As DataTable = DataSets.dsServers.Tables(0)
         For Each dr As DataRow In tabServers.DefaultView.ToTable(True, "S_OS").Rows
@@ -275,12 +275,12 @@ Public Class DocCreator
     End Sub
     Private Sub subSetRDBMSList()
         Dim dd As New DataSet()
-        Dim dtDomains As New DataTable("UniqueValues")
-        dtDomains.Columns.Add("Value", GetType(String))
-        dd.Tables.Add(dtDomains)
+        Dim dtValues As New DataTable("UniqueValues")
+        dtValues.Columns.Add("Value", GetType(String))
+        dd.Tables.Add(dtValues)
 
-        Dim tabServers As DataTable = Variables.dsDBInstance.Tables(0)
-        For Each dr As DataRow In tabServers.DefaultView.ToTable(True, "InstanceType").Rows
+        Dim tabInstances As DataTable = Variables.dsDBInstance.Tables(0)
+        For Each dr As DataRow In tabInstances.DefaultView.ToTable(True, "InstanceType").Rows
             Dim daRow As DataRow = dd.Tables(0).NewRow
             daRow("Value") = dr("InstanceType").ToString
             dd.Tables(0).Rows.Add(daRow)
@@ -289,12 +289,12 @@ Public Class DocCreator
     End Sub
     Private Sub subSetDBList()
         Dim dd As New DataSet()
-        Dim dtDomains As New DataTable("UniqueValues")
-        dtDomains.Columns.Add("Value", GetType(String))
-        dd.Tables.Add(dtDomains)
+        Dim dtValues As New DataTable("UniqueValues")
+        dtValues.Columns.Add("Value", GetType(String))
+        dd.Tables.Add(dtValues)
 
-        Dim tabServers As DataTable = Variables.dsDBInstance.Tables(0)
-        For Each dr As DataRow In tabServers.DefaultView.ToTable(True, "PhysicalServer").Rows
+        Dim tabInstances As DataTable = Variables.dsDBInstance.Tables(0)
+        For Each dr As DataRow In tabInstances.DefaultView.ToTable(True, "PhysicalServer").Rows
             Dim daRow As DataRow = dd.Tables(0).NewRow
             daRow("Value") = dr("PhysicalServer").ToString
             dd.Tables(0).Rows.Add(daRow)
@@ -306,7 +306,7 @@ Public Class DocCreator
     ''' gDPDomains, so it must run after subSetDomainVar. With no environment rows, gAuthentication
     ''' keeps its previous value.
     ''' </summary>
-    Private Sub subCheckAutheication()
+    Private Sub subCheckAuthentication()
         Dim dd As New DataSet()
         Dim dtAuth As New DataTable("UniqueValues")
         dtAuth.Columns.Add("Value", GetType(Boolean))
@@ -414,7 +414,7 @@ Public Class DocCreator
             subSetRDBMSList()
             subSetDBList()
             subSetServerOSList()
-            subCheckAutheication()
+            subCheckAuthentication()
             subSetVariables(document)
 
             'Builds suite servers
@@ -512,7 +512,7 @@ Public Class DocCreator
             subSetRDBMSList()
             subSetDBList()
             subSetServerOSList()
-            subCheckAutheication()
+            subCheckAuthentication()
             subSetVariables(document)
             'Builds suite servers
             subDrawServerTables(document)

@@ -31,99 +31,99 @@ Public Class EnvProperties
 
         ' Every row whose SE_ID equals gSelectedEnv adds a full property block, so duplicate IDs
         ' list their properties twice, and no match leaves the grid empty.
-        For Each lDataRowView As DataRow In dsSuiteEnvs.Tables(0).Rows
-            If CInt(lDataRowView("SE_ID")) = gSelectedEnv Then
+        For Each lDataRow As DataRow In dsSuiteEnvs.Tables(0).Rows
+            If CInt(lDataRow("SE_ID")) = gSelectedEnv Then
                 lSuiteProperty = "Suite"
-                lSuiteValue = lDataRowView("SE_Suite").ToString
+                lSuiteValue = lDataRow("SE_Suite").ToString
                 lPropertyType = "S"
                 subAddProperties(lSuiteProperty, lSuiteValue, lPropertyType)
 
                 lSuiteProperty = "Environment"
-                lSuiteValue = lDataRowView("SE_Env").ToString
+                lSuiteValue = lDataRow("SE_Env").ToString
                 lPropertyType = "S"
                 subAddProperties(lSuiteProperty, lSuiteValue, lPropertyType)
 
                 lSuiteProperty = "Software Version"
-                lSuiteValue = lDataRowView("SE_SoftwareVersion").ToString
+                lSuiteValue = lDataRow("SE_SoftwareVersion").ToString
                 lPropertyType = "S"
                 subAddProperties(lSuiteProperty, lSuiteValue, lPropertyType)
 
                 lSuiteProperty = "Path"
-                lSuiteValue = lDataRowView("SE_Path").ToString
+                lSuiteValue = lDataRow("SE_Path").ToString
                 lPropertyType = "S"
                 subAddProperties(lSuiteProperty, lSuiteValue, lPropertyType)
 
                 lSuiteProperty = "Data Folder"
-                lSuiteValue = lDataRowView("SE_DataFolder").ToString
+                lSuiteValue = lDataRow("SE_DataFolder").ToString
                 lPropertyType = "S"
                 subAddProperties(lSuiteProperty, lSuiteValue, lPropertyType)
 
                 lSuiteProperty = "Custom Folder"
-                lSuiteValue = lDataRowView("SE_CustomFolder").ToString
+                lSuiteValue = lDataRow("SE_CustomFolder").ToString
                 lPropertyType = "S"
                 subAddProperties(lSuiteProperty, lSuiteValue, lPropertyType)
 
                 lSuiteProperty = "System Folder"
-                lSuiteValue = lDataRowView("SE_SystemFolder").ToString
+                lSuiteValue = lDataRow("SE_SystemFolder").ToString
                 lPropertyType = "S"
                 subAddProperties(lSuiteProperty, lSuiteValue, lPropertyType)
 
                 lSuiteProperty = "Smart Client URI Folder"
-                lSuiteValue = lDataRowView("SE_SmartClientURI").ToString
+                lSuiteValue = lDataRow("SE_SmartClientURI").ToString
                 lPropertyType = "S"
                 subAddProperties(lSuiteProperty, lSuiteValue, lPropertyType)
 
                 lSuiteProperty = "SmartClient Mail Transport"
-                lSuiteValue = lDataRowView("SE_MailTransport").ToString
+                lSuiteValue = lDataRow("SE_MailTransport").ToString
                 lPropertyType = "S"
                 subAddProperties(lSuiteProperty, lSuiteValue, lPropertyType)
 
                 lSuiteProperty = "SmartClient SMTP Server"
-                lSuiteValue = lDataRowView("SE_MailSMTPServer").ToString
+                lSuiteValue = lDataRow("SE_MailSMTPServer").ToString
                 lPropertyType = "S"
                 subAddProperties(lSuiteProperty, lSuiteValue, lPropertyType)
 
                 lSuiteProperty = "Server Mail Transport"
-                lSuiteValue = lDataRowView("SE_DPMailTransport").ToString
+                lSuiteValue = lDataRow("SE_DPMailTransport").ToString
                 lPropertyType = "S"
                 subAddProperties(lSuiteProperty, lSuiteValue, lPropertyType)
 
                 lSuiteProperty = "Server SMTP Server"
-                lSuiteValue = lDataRowView("SE_DPMailSMTPServer").ToString
+                lSuiteValue = lDataRow("SE_DPMailSMTPServer").ToString
                 lPropertyType = "S"
                 subAddProperties(lSuiteProperty, lSuiteValue, lPropertyType)
 
                 lSuiteProperty = "Integrated Windows Authentication"
-                lSuiteValue = lDataRowView("SE_SingleSignOn").ToString
+                lSuiteValue = lDataRow("SE_SingleSignOn").ToString
                 lPropertyType = "B"
                 subAddProperties(lSuiteProperty, lSuiteValue, lPropertyType)
 
                 lSuiteProperty = "Valid Domains"
-                lSuiteValue = lDataRowView("SE_ValidDomains").ToString
+                lSuiteValue = lDataRow("SE_ValidDomains").ToString
                 lPropertyType = "S"
                 subAddProperties(lSuiteProperty, lSuiteValue, lPropertyType)
 
                 lSuiteProperty = "Enable Direct Upgrade"
-                lSuiteValue = lDataRowView("SE_EnableDirectUpgrade").ToString
+                lSuiteValue = lDataRow("SE_EnableDirectUpgrade").ToString
                 lPropertyType = "B"
                 subAddProperties(lSuiteProperty, lSuiteValue, lPropertyType)
 
                 lSuiteProperty = "Enable Package Finalise Schema Update"
-                lSuiteValue = lDataRowView("SE_EnablePackageFinalise").ToString
+                lSuiteValue = lDataRow("SE_EnablePackageFinalise").ToString
                 lPropertyType = "B"
                 subAddProperties(lSuiteProperty, lSuiteValue, lPropertyType)
                 'Changes for CPRGroup Access(CPR Properties)
 
-                If lDataRowView("SE_CPRProductSetURI").ToString.Trim() <> "" Then
+                If lDataRow("SE_CPRProductSetURI").ToString.Trim() <> "" Then
                     ' The CPR rows are only listed when the URI is non-blank after trimming. The
                     ' timeout is shown only together with the URI.
                     lSuiteProperty = "CPR Uri"
-                    lSuiteValue = lDataRowView("SE_CPRProductSetURI").ToString
+                    lSuiteValue = lDataRow("SE_CPRProductSetURI").ToString
                     lPropertyType = "S"
                     subAddProperties(lSuiteProperty, lSuiteValue, lPropertyType)
 
                     lSuiteProperty = "CPR Timeout"
-                    lSuiteValue = lDataRowView("SE_CPRTimeout").ToString
+                    lSuiteValue = lDataRow("SE_CPRTimeout").ToString
                     lPropertyType = "S"
                     subAddProperties(lSuiteProperty, lSuiteValue, lPropertyType)
                 End If

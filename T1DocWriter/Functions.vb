@@ -1309,7 +1309,7 @@ Module Functions
     ''' Fill adds rows to whatever dsToLoad already holds, so datasets reused across loads are
     ''' cleared between them. Any error is shown in a message box and returns False.
     ''' </summary>
-    Public Function subLoadDataSet(ByRef sqlString As String, ByRef dsToLoad As DataSet, ByRef myConnection As String, ByRef connectionType As String) As Boolean
+    Public Function funLoadDataSet(ByRef sqlString As String, ByRef dsToLoad As DataSet, ByRef myConnection As String, ByRef connectionType As String) As Boolean
 
         Try
             Dim mySqlConnection As New SqlConnection(myConnection)
@@ -1330,9 +1330,9 @@ Module Functions
         Dim strSQL As String = ""
         Dim tBServer As DataRow
         Dim sDatabase As DataRow
-        Dim gUsername As String = ""
-        Dim gPassword As String = ""
-        Dim gConnectionString As String = ""
+        Dim lUsername As String = ""
+        Dim lPassword As String = ""
+        Dim lConnectionString As String = ""
         Dim vDefaultDatabase As String = ""
         Dim sSystemTable As DataTable = DataSets.dsDatabasesTB.Tables(0)
 
@@ -1341,24 +1341,24 @@ Module Functions
         For Each tBServer In sSystemTable.DefaultView.ToTable(True, "DB_Instance").Rows
             For Each sDatabase In DataSets.dsDatabasesTB.Tables(0).Rows
                 If tBServer.Item("DB_Instance").ToString.ToUpper = sDatabase.Item("DB_Instance").ToString.ToUpper Then
-                    gUsername = sDatabase.Item("DB_Login").ToString
-                    gPassword = sDatabase.Item("DB_Password").ToString
+                    lUsername = sDatabase.Item("DB_Login").ToString
+                    lPassword = sDatabase.Item("DB_Password").ToString
                     gSelectedEnvName = sDatabase.Item("DB_Env").ToString
                     gSelectedSuiteName = sDatabase.Item("DB_Suite").ToString
                     Exit For
                 End If
             Next
 
-            If gUsername <> "" And gPassword <> "" Then
+            If lUsername <> "" And lPassword <> "" Then
 
-                gConnectionString = setConnectionString(tBServer.Item("DB_Instance").ToString, gUsername, gPassword)
+                lConnectionString = setConnectionString(tBServer.Item("DB_Instance").ToString, lUsername, lPassword)
                 gInstanceOrAliasName = tBServer.Item("DB_Instance").ToString
                 gDBType = sDatabase.Item("DB_Type").ToString
 
                 subSetInstanceDetails()
                 ' dsDBInstance is not cleared here, so results from every instance accumulate in
                 ' it.
-                subLoadDataSet(sqlInstanceDetails, dsDBInstance, gConnectionString, gDBType)
+                funLoadDataSet(sqlInstanceDetails, dsDBInstance, lConnectionString, gDBType)
 
             End If
 
@@ -1370,29 +1370,29 @@ Module Functions
 
         Dim strSQL As String = ""
         Dim rowDB As DataRow
-        Dim gUsername As String = ""
-        Dim gPassword As String = ""
-        Dim gConnectionString As String = ""
+        Dim lUsername As String = ""
+        Dim lPassword As String = ""
+        Dim lConnectionString As String = ""
 
         For Each rowDB In DataSets.dsDatabasesTB.Tables(0).Rows
 
-            gUsername = rowDB.Item("DB_Login").ToString
-            gPassword = rowDB.Item("DB_Password").ToString
+            lUsername = rowDB.Item("DB_Login").ToString
+            lPassword = rowDB.Item("DB_Password").ToString
             gSelectedEnvName = rowDB.Item("DB_Env").ToString
             gSelectedSuiteName = rowDB.Item("DB_Suite").ToString
             gSystemID = rowDB.Item("DB_SystemID").ToString
 
             ' Rows without both a login and a password are skipped.
-            If gUsername <> "" And gPassword <> "" Then
+            If lUsername <> "" And lPassword <> "" Then
 
-                gConnectionString = setConnectionString(rowDB.Item("DB_Instance").ToString, gUsername, gPassword)
+                lConnectionString = setConnectionString(rowDB.Item("DB_Instance").ToString, lUsername, lPassword)
                 gTBDBDatabase = rowDB.Item("DB_Name").ToString
                 gInstanceOrAliasName = rowDB.Item("DB_Instance").ToString
                 gDBType = rowDB.Item("DB_Type").ToString
 
                 subSetDBDetails()
                 ' Results from each database accumulate in dsDBDatabase.
-                subLoadDataSet(sqlDatabaseDetails, dsDBDatabase, gConnectionString, gDBType)
+                funLoadDataSet(sqlDatabaseDetails, dsDBDatabase, lConnectionString, gDBType)
 
             End If
         Next
@@ -1405,23 +1405,23 @@ Module Functions
         Dim tBServer As DataRow
         Dim rowPrinter As DataRow
         Dim rowP2 As DataRow
-        Dim gUsername As String = ""
-        Dim gPassword As String = ""
-        Dim gConnectionString As String = ""
+        Dim lUsername As String = ""
+        Dim lPassword As String = ""
+        Dim lConnectionString As String = ""
 
         For Each tBServer In DataSets.dsDatabasesTB.Tables(0).Rows
             ' Printers are read from TB databases only. Each is copied with its environment, suite
             ' and database so subSetPrinters can group them.
             If tBServer.Item("DB_SystemID").ToString.ToUpper = "TB" Then
 
-                gUsername = tBServer.Item("DB_Login").ToString
-                gPassword = tBServer.Item("DB_Password").ToString
+                lUsername = tBServer.Item("DB_Login").ToString
+                lPassword = tBServer.Item("DB_Password").ToString
 
-                gConnectionString = setConnectionString(tBServer.Item("DB_Instance").ToString, gUsername, gPassword)
+                lConnectionString = setConnectionString(tBServer.Item("DB_Instance").ToString, lUsername, lPassword)
                 gTBDBDatabase = tBServer.Item("DB_Name").ToString
                 gDBType = tBServer.Item("DB_Type").ToString
 
-                subLoadDataSet(sqlPrinters, dsPrinters, gConnectionString, gDBType)
+                funLoadDataSet(sqlPrinters, dsPrinters, lConnectionString, gDBType)
 
                 For Each rowPrinter In dsPrinters.Tables(0).Rows
                     rowP2 = DataSets.dsPrintersTB.Tables(0).NewRow
@@ -1455,21 +1455,21 @@ Module Functions
         Dim tBServer As DataRow
         Dim rowDB1 As DataRow
         Dim rowDB2 As DataRow
-        Dim gUsername As String = ""
-        Dim gPassword As String = ""
-        Dim gConnectionString As String = ""
+        Dim lUsername As String = ""
+        Dim lPassword As String = ""
+        Dim lConnectionString As String = ""
 
         For Each tBServer In DataSets.dsDatabasesTB.Tables(0).Rows
             If tBServer.Item("DB_SystemID").ToString.ToUpper = "TB" Then
 
-                gUsername = tBServer.Item("DB_Login").ToString
-                gPassword = tBServer.Item("DB_Password").ToString
+                lUsername = tBServer.Item("DB_Login").ToString
+                lPassword = tBServer.Item("DB_Password").ToString
 
-                gConnectionString = setConnectionString(tBServer.Item("DB_Instance").ToString, gUsername, gPassword)
+                lConnectionString = setConnectionString(tBServer.Item("DB_Instance").ToString, lUsername, lPassword)
                 gTBDBDatabase = tBServer.Item("DB_Name").ToString
                 gDBType = tBServer.Item("DB_Type").ToString
 
-                subLoadDataSet(sqlDBFileSize, dsDBFileSize, gConnectionString, gDBType)
+                funLoadDataSet(sqlDBFileSize, dsDBFileSize, lConnectionString, gDBType)
 
                 For Each rowDB1 In dsDBFileSize.Tables(0).Rows
                     rowDB2 = DataSets.dsDBFileSizeTB.Tables(0).NewRow
@@ -1489,14 +1489,14 @@ Module Functions
         For Each tBServer In DataSets.dsDatabasesTB.Tables(0).Rows
             If tBServer.Item("DB_SystemID").ToString.ToUpper = "A1" Then
 
-                gUsername = tBServer.Item("DB_Login").ToString
-                gPassword = tBServer.Item("DB_Password").ToString
+                lUsername = tBServer.Item("DB_Login").ToString
+                lPassword = tBServer.Item("DB_Password").ToString
 
-                gConnectionString = setConnectionString(tBServer.Item("DB_Instance").ToString, gUsername, gPassword)
+                lConnectionString = setConnectionString(tBServer.Item("DB_Instance").ToString, lUsername, lPassword)
                 gA1DBDatabase = tBServer.Item("DB_Name").ToString
                 gDBType = tBServer.Item("DB_Type").ToString
 
-                subLoadDataSet(sqlDBFileSize, dsDBFileSize, gConnectionString, gDBType)
+                funLoadDataSet(sqlDBFileSize, dsDBFileSize, lConnectionString, gDBType)
 
                 For Each rowDB1 In dsDBFileSize.Tables(0).Rows
                     rowDB2 = DataSets.dsDBFileSizeTB.Tables(0).NewRow
@@ -1550,21 +1550,21 @@ Module Functions
         Dim strSQL As String = ""
         Dim rowDB1 As DataRow
         Dim rowDB2 As DataRow
-        Dim gUsername As String = ""
-        Dim gPassword As String = ""
-        Dim gConnectionString As String = ""
+        Dim lUsername As String = ""
+        Dim lPassword As String = ""
+        Dim lConnectionString As String = ""
 
         For Each rowDB As DataRow In DataSets.dsDatabasesTB.Tables(0).Rows
             If rowDB.Item("DB_SystemID").ToString.ToUpper = "TB" Then
 
-                gUsername = rowDB.Item("DB_Login").ToString
-                gPassword = rowDB.Item("DB_Password").ToString
+                lUsername = rowDB.Item("DB_Login").ToString
+                lPassword = rowDB.Item("DB_Password").ToString
 
-                gConnectionString = setConnectionString(rowDB.Item("DB_Instance").ToString, gUsername, gPassword)
+                lConnectionString = setConnectionString(rowDB.Item("DB_Instance").ToString, lUsername, lPassword)
                 gTBDBDatabase = rowDB.Item("DB_Name").ToString
                 gDBType = rowDB.Item("DB_Type").ToString
 
-                subLoadDataSet(sqlDPQueues, dsQueues, gConnectionString, gDBType)
+                funLoadDataSet(sqlDPQueues, dsQueues, lConnectionString, gDBType)
 
                 For Each rowDB1 In dsQueues.Tables(0).Rows
                     rowDB2 = DataSets.dsDPQueues.Tables(0).NewRow
@@ -1813,10 +1813,10 @@ Module Functions
         Dim tblT1Configs As Table
         Dim lEnv As String = ""
         Dim lDefaultSuite As String = ""
-        Dim vReceive As String = ""
-        Dim vReceivePort As String = ""
-        Dim vSend As String = "Undefined"
-        Dim vSendPort As String = "Undefined"
+        Dim vHostLabel As String = ""
+        Dim vHost As String = ""
+        Dim vPortLabel As String = "Undefined"
+        Dim vPort As String = "Undefined"
 
         tblT1Configs = Nothing
 
@@ -1865,21 +1865,21 @@ Module Functions
                     subCreateConnectRow(lDoc, tblT1Configs, 6, "Sending - Use Authentication", row.Item("T1_EnableAuthSend").ToString.Trim, colWhite, colWhite, TableBorderLineStyle.Single, TableBorderLineStyle.Single)
 
                     ' An IMAP host takes precedence; POP3 values are shown only when no IMAP host
-                    ' is set. Here vSend and vSendPort carry the receiving port label and value.
+                    ' is set.
                     If Not row.Item("T1_IMAPHost").ToString.Trim = "" Then
-                        vReceive = "Receiving - IMAP4 Host"
-                        vReceivePort = row.Item("T1_IMAPHost").ToString.Trim
-                        vSend = "Receiving - IMAP4 Port"
-                        vSendPort = row.Item("T1_IMAPPort").ToString.Trim
+                        vHostLabel = "Receiving - IMAP4 Host"
+                        vHost = row.Item("T1_IMAPHost").ToString.Trim
+                        vPortLabel = "Receiving - IMAP4 Port"
+                        vPort = row.Item("T1_IMAPPort").ToString.Trim
                     Else
-                        vReceive = "Receiving - POP3 Host"
-                        vReceivePort = row.Item("T1_POP3Host").ToString.Trim
-                        vSend = "Receiving - POP3 Port"
-                        vSendPort = row.Item("T1_POP3Port").ToString.Trim
+                        vHostLabel = "Receiving - POP3 Host"
+                        vHost = row.Item("T1_POP3Host").ToString.Trim
+                        vPortLabel = "Receiving - POP3 Port"
+                        vPort = row.Item("T1_POP3Port").ToString.Trim
                     End If
 
-                    subCreateConnectRow(lDoc, tblT1Configs, 7, vReceive, vReceivePort, colWhite, colWhite, TableBorderLineStyle.Single, TableBorderLineStyle.Single)
-                    subCreateConnectRow(lDoc, tblT1Configs, 8, vSend, vSendPort, colWhite, colWhite, TableBorderLineStyle.Single, TableBorderLineStyle.Single)
+                    subCreateConnectRow(lDoc, tblT1Configs, 7, vHostLabel, vHost, colWhite, colWhite, TableBorderLineStyle.Single, TableBorderLineStyle.Single)
+                    subCreateConnectRow(lDoc, tblT1Configs, 8, vPortLabel, vPort, colWhite, colWhite, TableBorderLineStyle.Single, TableBorderLineStyle.Single)
                     subCreateConnectRow(lDoc, tblT1Configs, 9, "Receiving - Secure Channel", funGetReceiveSecure(row.Item("T1_EnableSSLReceive").ToString.Trim), colWhite, colWhite, TableBorderLineStyle.Single, TableBorderLineStyle.Single)
                     subCreateConnectRow(lDoc, tblT1Configs, 10, "Receiving - Use Authentication", row.Item("T1_EnableAuthReceive").ToString.Trim, colWhite, colWhite, TableBorderLineStyle.Single, TableBorderLineStyle.Single)
 
@@ -1925,7 +1925,7 @@ Module Functions
                                             vConnectionString = setConnectionString(rowDB.Item("DB_Instance").ToString, vUName, vPswd)
                                             DataSets.dsTableCount.Clear()
                                             gDBType = rowDB.Item("DB_Type").ToString
-                                            subLoadDataSet(sqlT1Connect, dsT1C, vConnectionString, gDBType)
+                                            funLoadDataSet(sqlT1Connect, dsT1C, vConnectionString, gDBType)
 
                                             For Each rowTFS As DataRow In dsT1C.Tables(0).Rows
                                                 Dim row As DataRow = DataSets.dsT1Connect.Tables(0).NewRow
@@ -1979,30 +1979,30 @@ Module Functions
         Dim tBServer As DataRow
         Dim rowFolder As DataRow
         Dim rowF As DataRow
-        Dim gUsername As String = ""
-        Dim gPassword As String = ""
-        Dim gConnectionString As String = ""
+        Dim lUsername As String = ""
+        Dim lPassword As String = ""
+        Dim lConnectionString As String = ""
 
         For Each row As DataRow In DataSets.dsDatabasesTB.Tables(0).Rows
 
-            gUsername = row.Item("DB_Login").ToString
-            gPassword = row.Item("DB_Password").ToString
+            lUsername = row.Item("DB_Login").ToString
+            lPassword = row.Item("DB_Password").ToString
             gSelectedEnvName = row.Item("DB_Env").ToString
             gSelectedSuiteName = row.Item("DB_Suite").ToString
 
 
             ' This comparison is case-sensitive, unlike the other TB checks in this module.
             If row.Item("DB_SystemID").ToString = "TB" Then
-                If Not gUsername = "" And Not gPassword = "" Then
+                If Not lUsername = "" And Not lPassword = "" Then
 
-                    gConnectionString = setConnectionString(row.Item("DB_Instance").ToString, gUsername, gPassword)
+                    lConnectionString = setConnectionString(row.Item("DB_Instance").ToString, lUsername, lPassword)
                     gTBDBDatabase = row.Item("DB_Name").ToString
                     gInstanceOrAliasName = row.Item("DB_Instance").ToString
                     gDBType = row.Item("DB_Type").ToString
 
                     ' Cleared before each load, since Fill appends.
                     dsFolders.Clear()
-                    subLoadDataSet(sqlServerFolders, dsFolders, gConnectionString, gDBType)
+                    funLoadDataSet(sqlServerFolders, dsFolders, lConnectionString, gDBType)
 
                     For Each rowFolder In dsFolders.Tables(0).Rows
                         rowF = DataSets.dsServerFolders.Tables(0).NewRow
@@ -2479,7 +2479,7 @@ Module Functions
     ''' </summary>
     Public Sub subSetNTier(ByVal lDoc As Document)
 
-        Dim MyNTier As Boolean = False
+        Dim lHasNTier As Boolean = False
         Dim baseDirectory As String = ""
         Dim machineName As String = ""
         Dim webAddress As String = ""
@@ -2489,10 +2489,10 @@ Module Functions
         For Each row As DataRow In DataSets.dsConfigs.Tables(0).Rows
             ' One configuration with NTier set is enough to keep the section; otherwise the
             ' section marked t1NTierDelete is removed. SEC_NTier must convert to Boolean.
-            If CBool(row.Item("SEC_NTier").ToString) = True Then MyNTier = True
+            If CBool(row.Item("SEC_NTier").ToString) = True Then lHasNTier = True
         Next
 
-        If MyNTier = False Then
+        If lHasNTier = False Then
             vRange = lDoc.Bookmarks("t1NTierDelete").Range
             lDoc.Delete(vRange)
         Else
@@ -2538,13 +2538,13 @@ Module Functions
 
         Dim strRet As String = ""
 
-        Dim strDataSet As DataSet
-        strDataSet = New DataSet
+        Dim dsNTierServers As DataSet
+        dsNTierServers = New DataSet
 
-        Dim strDataTable As DataTable
-        strDataTable = New DataTable("UniqueValues")
-        strDataTable.Columns.Add("Value", GetType(System.String))
-        strDataSet.Tables.Add(strDataTable)
+        Dim dtNTierServers As DataTable
+        dtNTierServers = New DataTable("UniqueValues")
+        dtNTierServers.Columns.Add("Value", GetType(System.String))
+        dsNTierServers.Tables.Add(dtNTierServers)
 
         For Each row As DataRow In DataSets.dsRoles.Tables(0).Rows
             If row.Item("SR_Suite").ToString.ToUpper = lSuite.ToUpper Then
@@ -2554,9 +2554,9 @@ Module Functions
                         If CInt(rowS.Item("S_ID").ToString) = CInt(row.Item("SR_S_ID").ToString) Then
 
                             If row.Item("SR_Role").ToString.ToUpper = "NTIER" Then
-                                Dim r As DataRow = strDataSet.Tables(0).NewRow
+                                Dim r As DataRow = dsNTierServers.Tables(0).NewRow
                                 r("Value") = CType(rowS.Item("S_Name").ToString, String)
-                                strDataSet.Tables(0).Rows.Add(r)
+                                dsNTierServers.Tables(0).Rows.Add(r)
                             End If
 
                         End If
@@ -2566,7 +2566,7 @@ Module Functions
             End If
         Next
 
-        strRet = funGetListString(strDataSet)
+        strRet = funGetListString(dsNTierServers)
 
         ' The sentinel from funGetListString means no NTier server matched.
         If strRet = "++EMPTY++STRING++" Then
@@ -2584,7 +2584,7 @@ Module Functions
     Public Sub subGetRenderingInfo()
 
         Dim vTableCount As Integer
-        Dim strSQL As String = ""
+        Dim vConnectionString As String = ""
         Dim vLogin As String = ""
         Dim vPswd As String = ""
         Dim vEnv As String = ""
@@ -2598,23 +2598,23 @@ Module Functions
                 vEnv = row.Item("DB_Env").ToString
                 If row.Item("DB_SystemID").ToString = "TB" Then
                     If Not vLogin = "" And Not vPswd = "" Then
-                        strSQL = setConnectionString(row.Item("DB_Instance").ToString, vLogin, vPswd)
+                        vConnectionString = setConnectionString(row.Item("DB_Instance").ToString, vLogin, vPswd)
                         ' The table count is checked first so the rendering URL query runs only
                         ' where its table exists. The rendering location query runs for every such
                         ' database.
                         dsTableExists.Clear()
                         dsRender1.Clear()
                         dsRender2.Clear()
-                        subLoadDataSet(sqlECMTableExist, dsTableExists, strSQL, gDBType)
+                        funLoadDataSet(sqlECMTableExist, dsTableExists, vConnectionString, gDBType)
                         For Each row3 As DataRow In dsTableExists.Tables(0).Rows
                             vTableCount = CInt(row3.Item("tableCount").ToString)
                         Next
 
                         If vTableCount > 0 Then
-                            subLoadDataSet(sqlRenderingURL, dsRender1, strSQL, gDBType)
+                            funLoadDataSet(sqlRenderingURL, dsRender1, vConnectionString, gDBType)
                         End If
 
-                        subLoadDataSet(sqlRenderingLocation, dsRender2, strSQL, gDBType)
+                        funLoadDataSet(sqlRenderingLocation, dsRender2, vConnectionString, gDBType)
 
                         ' Results go to the ECM configuration with the same environment and
                         ' configuration name. With several result rows, the last one wins.

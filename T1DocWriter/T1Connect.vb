@@ -73,7 +73,7 @@ Public Class T1Connect
 
    End Sub
 
-   Private Sub ConfigProperties_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+   Private Sub T1Connect_Load(sender As Object, e As EventArgs) Handles MyBase.Load
       Me.Text = "T1Connect Properties - " & gSelectedCiAEnv
 
       subProperties()

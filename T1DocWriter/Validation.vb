@@ -104,28 +104,28 @@ Module Validation
     Private Sub subValidateIISSettings()
         Dim DR As DataRow
         Dim NDR As DataRow
-        Dim Value As Boolean
+        Dim AllExpected As Boolean
 
         For Each DR In dsIISSettings.Tables(0).Rows
-            Value = True
+            AllExpected = True
             If (CInt(DR("I_PoolQueueLength").ToString) <> 10000) Then
-                Value = False
+                AllExpected = False
             End If
             If (CInt(DR("I_PoolRecyclingRegularTimeInterval").ToString) <> 0) Then
-                Value = False
+                AllExpected = False
             End If
             If (DR("I_PoolStartMode").ToString <> "AlwaysRunning") Then
-                Value = False
+                AllExpected = False
             End If
             If (DR("I_PoolIdleTimeoutAction").ToString <> "Suspend") Then
-                Value = False
+                AllExpected = False
             End If
             ' CBool raises an exception on a blank cell, so I_PreloadEnabled must hold a value it
             ' can convert.
             If (CBool(DR("I_PreloadEnabled").ToString) <> True) Then
-                Value = False
+                AllExpected = False
             End If
-            If (Value <> True) Then
+            If (AllExpected <> True) Then
                 NDR = dsValidate.Tables(0).NewRow
                 NDR("V_Code") = "IIS"
                 NDR("V_Description") = String.Format("The CiAnywhere IIS Settings for the {0} environment have not been updated in the CiAnywhereWeb_roledefaults.xml file.", DR("I_Env"))
@@ -277,7 +277,7 @@ Module Validation
         Dim NDR As DataRow
         Dim MinCores As Integer
         Dim ServerID As String
-        Dim SuiteID As String
+        Dim RoleServerID As String
         Dim ServerCPUs As String
 
 
@@ -287,14 +287,14 @@ Module Validation
             MinCores = 1
             For Each DR2 In dsRoles.Tables(0).Rows
                 ServerID = DR("S_ID").ToString()
-                SuiteID = DR2("SR_S_ID").ToString()
+                RoleServerID = DR2("SR_S_ID").ToString()
 
                 ' Blank IDs are read as 0 so CInt does not fail, which also makes a blank server
                 ' ID match roles with a blank SR_S_ID.
                 If (ServerID.Trim() = "") Then ServerID = "0"
-                If (SuiteID.Trim() = "") Then SuiteID = "0"
+                If (RoleServerID.Trim() = "") Then RoleServerID = "0"
 
-                If (CInt(ServerID) = CInt(SuiteID)) Then
+                If (CInt(ServerID) = CInt(RoleServerID)) Then
 
                     Select Case DR2("SR_Role").ToString
                         Case "DP", "Ci2DP"

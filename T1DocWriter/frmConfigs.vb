@@ -37,8 +37,8 @@ Public Class frmConfigs
         gSelectedConfig = CInt(gvConfigs.GetRowCellValue(gvConfigs.FocusedRowHandle, "SEC_ID"))
         gSelectedConfigName = CStr(gvConfigs.GetRowCellValue(gvConfigs.FocusedRowHandle, "SEC_ConfigName"))
 
-        Dim frmManipCenter As New frmDatabaseConnectors
-        frmManipCenter.ShowDialog()
+        Dim frmConnectors As New frmDatabaseConnectors
+        frmConnectors.ShowDialog()
 
     End Sub 'butDataConnectors_Click
     Private Sub butProperties_Click(sender As Object, e As EventArgs) Handles butProperties.Click

@@ -5,7 +5,7 @@ Imports DevExpress.XtraEditors.Repository
 
 Public Class frmDPQueues
 
-    Private Sub frmDPServers_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmDPQueues_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Me.Text = String.Format("DP Queues - {0} {1} ({2})", gSelectedSuiteName, gSelectedEnvName, gSelectedDPServer)
 

@@ -74,7 +74,7 @@ Public Class frmDatabaseConnectors
 
         'On form load, find out if the config only uses one database instance or not based on if an archive connector exists. 
         'Please note yhat the TB connector is being ignored and only the A1 connector is checked.
-        Dim IN_Archive As String = ""
+        Dim lArchiveInstance As String = ""
         For Each xRow As DataRow In dsDatabases.Tables(0).Rows
             ' Rows are matched by suite, environment and config name rather than DB_CONF_ID; with
             ' no Exit For, the last matching A1 or TB row wins.
@@ -84,7 +84,7 @@ Public Class frmDatabaseConnectors
                         If xRow("DB_SystemID").ToString.ToUpper = "A1" Then
                             gA1DBDatabase = xRow("DB_Name").ToString
                             gA1DBLogin = xRow("DB_Login").ToString
-                            IN_Archive = xRow("DB_Instance").ToString
+                            lArchiveInstance = xRow("DB_Instance").ToString
                             lArchiveFound = True
                         End If
                         If xRow("DB_SystemID").ToString.ToUpper = "TB" Then
@@ -99,7 +99,7 @@ Public Class frmDatabaseConnectors
         ' These comparisons are case-sensitive, unlike the Unique list built in
         ' subConfigProperties.
         If lArchiveFound = True Then 'if TB and A1 are same DB and same Login on same instance ignore archive connector
-            If IN_Archive = gTBInstance Then
+            If lArchiveInstance = gTBInstance Then
                 If gA1DBDatabase = gTBDBDatabase Then
                     If gA1DBLogin = gTBDBLogin Then
                         lArchiveFound = False

@@ -15,48 +15,48 @@ Public Class frmServerFolders
     End Sub
 
     Private Sub subCreateQuery()
-        Dim cols As String = lEnvSuiteFilter & " "
+        Dim vFilter As String = lEnvSuiteFilter & " "
         Dim hasAddedFirst As Boolean = False
 
         ' Checked kinds are joined with OR, so a row shows if it matches any of them. Checking 1
         ' and 4 gives base and ( [SF_DirCode] like '$%' OR [SF_DirPath] like '\\%' ).
         For Each item As Controls.CheckedListBoxItem In viewCombo.Properties.Items
             If item.CheckState = CheckState.Checked Then
-                If hasAddedFirst = False Then cols = lEnvSuiteFilter & "and ( "
+                If hasAddedFirst = False Then vFilter = lEnvSuiteFilter & "and ( "
                 ' Item values are the strings "1" to "5" from the designer.
                 If CInt(DirectCast(item, DevExpress.XtraEditors.Controls.ListBoxItem).Value) = 1 Then
                     If hasAddedFirst = False Then
-                        cols = cols & "[SF_DirCode] like '$%' "
+                        vFilter = vFilter & "[SF_DirCode] like '$%' "
                     Else
-                        cols = cols & "OR [SF_DirCode] like '$%' "
+                        vFilter = vFilter & "OR [SF_DirCode] like '$%' "
                     End If
                     hasAddedFirst = True
                 ElseIf CInt(DirectCast(item, DevExpress.XtraEditors.Controls.ListBoxItem).Value) = 2 Then
                     If hasAddedFirst = False Then
-                        cols = cols & "[SF_DirCode] not like '$%' "
+                        vFilter = vFilter & "[SF_DirCode] not like '$%' "
                     Else
-                        cols = cols & "OR [SF_DirCode] not like '$%' "
+                        vFilter = vFilter & "OR [SF_DirCode] not like '$%' "
                     End If
                     hasAddedFirst = True
                 ElseIf CInt(DirectCast(item, DevExpress.XtraEditors.Controls.ListBoxItem).Value) = 3 Then
                     If hasAddedFirst = False Then
-                        cols = cols & "[SF_DirPath] like '%:%' "
+                        vFilter = vFilter & "[SF_DirPath] like '%:%' "
                     Else
-                        cols = cols & "OR [SF_DirPath] like '%:%' "
+                        vFilter = vFilter & "OR [SF_DirPath] like '%:%' "
                     End If
                     hasAddedFirst = True
                 ElseIf CInt(DirectCast(item, DevExpress.XtraEditors.Controls.ListBoxItem).Value) = 4 Then
                     If hasAddedFirst = False Then
-                        cols = cols & "[SF_DirPath] like '\\%' "
+                        vFilter = vFilter & "[SF_DirPath] like '\\%' "
                     Else
-                        cols = cols & "OR [SF_DirPath] like '\\%' "
+                        vFilter = vFilter & "OR [SF_DirPath] like '\\%' "
                     End If
                     hasAddedFirst = True
                 ElseIf CInt(DirectCast(item, DevExpress.XtraEditors.Controls.ListBoxItem).Value) = 5 Then
                     If hasAddedFirst = False Then
-                        cols = cols & "[SF_DirPath] like '%..%' "
+                        vFilter = vFilter & "[SF_DirPath] like '%..%' "
                     Else
-                        cols = cols & "OR [SF_DirPath] like '%..%' "
+                        vFilter = vFilter & "OR [SF_DirPath] like '%..%' "
                     End If
                     hasAddedFirst = True
                 End If
@@ -65,13 +65,13 @@ Public Class frmServerFolders
 
         ' With nothing checked, 1 = 2 hides every row instead of dropping the view filter.
         If hasAddedFirst = False Then
-            cols = lEnvSuiteFilter & " and ( 1 = 2 )"
+            vFilter = lEnvSuiteFilter & " and ( 1 = 2 )"
         Else
-            cols = cols & ")"
+            vFilter = vFilter & ")"
         End If
 
-        If cols.Trim() <> "" Then
-            gvServerFolders.ActiveFilterString = cols
+        If vFilter.Trim() <> "" Then
+            gvServerFolders.ActiveFilterString = vFilter
         End If
     End Sub
 

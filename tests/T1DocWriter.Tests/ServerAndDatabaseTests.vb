@@ -60,7 +60,7 @@ Public Class ServerAndDatabaseTests
             Sub()
             Dim ok As Boolean = True
             Dim ds As New DataSet
-            Dim messages = UI.Said(Sub() ok = Functions.subLoadDataSet(sqlPrinters, ds, setConnectionString("localhost", "t1prod", "Wrong#Pass"), "SQLSERV"))
+            Dim messages = UI.Said(Sub() ok = Functions.funLoadDataSet(sqlPrinters, ds, setConnectionString("localhost", "t1prod", "Wrong#Pass"), "SQLSERV"))
             Assert.False(ok)
             ' Mono's SqlException.Message repeats the server's error after its own first line.
             Assert.StartsWith("Login failed for user 't1prod'.", Assert.Single(messages))

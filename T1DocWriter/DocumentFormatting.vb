@@ -1,7 +1,7 @@
 Imports DevExpress.XtraRichEdit.API.Native
 Imports System.Drawing
 
-Module DocumentFormatvb
+Module DocumentFormatting
 
 #Region "Procedure Decleration"
 #Region "Login Row"
