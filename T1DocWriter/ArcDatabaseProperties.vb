@@ -18,7 +18,6 @@ Public Class ArcDatabaseProperties
         gcArcDatabaseProperties.DataSource = dsProperties.Tables(0)
 
         Dim lFileName As String = ""
-        Dim drA1DBConfig As DataRow
         Dim dtA1DBFiles As DataTable = dsDBFileSizeTB.Tables(0)
 
         For Each dr As DataRow In dsDBDatabase.Tables(0).Rows

@@ -99,9 +99,7 @@ Public Class DatabaseProperties
 
     Private Sub gvDatabaseProperties_CustomDrawCell(sender As Object, e As RowCellCustomDrawEventArgs) Handles gvDatabaseProperties.CustomDrawCell
         ' Only the Value column is coloured; the Property column keeps the grid's look.
-        Dim conclusion = If(e.Column.FieldName = "PropertyValue", True, False)
-
-        If conclusion Then
+        If e.Column.FieldName = "PropertyValue" Then
             If Convert.ToString(e.Column.View.GetRowCellValue(e.RowHandle, "PropertyName")) = "Compatibility" Then
                 ' The instance level is looked up again each time this cell is drawn.
                 If Convert.ToInt16(e.Column.View.GetRowCellValue(e.RowHandle, "PropertyValue")) <> getInstanceCompatibility() Then e.Appearance.BackColor = Color.LightSalmon

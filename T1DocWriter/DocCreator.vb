@@ -35,8 +35,7 @@ Public Class DocCreator
 
     Private Sub butBrowseToXML_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butBrowseToXML.Click
 
-        Dim newDialog As New OpenFileDialog
-        Dim fileDialog As OpenFileDialog = newDialog
+        Dim fileDialog As New OpenFileDialog
 
         'Set the filter
         fileDialog.Filter = "XML Files (*.xml)|*.xml"

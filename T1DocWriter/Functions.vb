@@ -534,8 +534,6 @@ Module Functions
     ''' </summary>
     Public Sub subSetEnvironments(ByVal lDoc As Document)
 
-        Dim lK As Integer
-
         Dim lHeadingNumber As Integer = 5
         If gTransDoc = True Then
             lHeadingNumber = 3
@@ -1327,7 +1325,6 @@ Module Functions
 
     Public Sub subLoadInstances()
 
-        Dim strSQL As String = ""
         Dim tBServer As DataRow
         Dim sDatabase As DataRow
         Dim lUsername As String = ""
@@ -1368,7 +1365,6 @@ Module Functions
 
     Public Sub subLoadDatabases()
 
-        Dim strSQL As String = ""
         Dim rowDB As DataRow
         Dim lUsername As String = ""
         Dim lPassword As String = ""
@@ -1401,7 +1397,6 @@ Module Functions
 
     Public Sub subLoadPrinters()
 
-        Dim strSQL As String = ""
         Dim tBServer As DataRow
         Dim rowPrinter As DataRow
         Dim rowP2 As DataRow
@@ -1451,7 +1446,6 @@ Module Functions
     ''' </summary>
     Public Sub subLoadDBFileSize()
 
-        Dim strSQL As String = ""
         Dim tBServer As DataRow
         Dim rowDB1 As DataRow
         Dim rowDB2 As DataRow
@@ -1547,7 +1541,6 @@ Module Functions
     ''' </summary>
     Public Sub subLoadDPQueues()
 
-        Dim strSQL As String = ""
         Dim rowDB1 As DataRow
         Dim rowDB2 As DataRow
         Dim lUsername As String = ""
@@ -1975,8 +1968,6 @@ Module Functions
     ''' </summary>
     Public Sub subLoadServerFolders()
 
-        Dim strSQL As String = ""
-        Dim tBServer As DataRow
         Dim rowFolder As DataRow
         Dim rowF As DataRow
         Dim lUsername As String = ""
@@ -2094,7 +2085,6 @@ Module Functions
 
     Public Sub subGetClientEmail(ByVal lDoc As Document)
 
-        Dim vTable As String = ""
         Dim vReceive As String = ""
 
         Dim lRow As Integer
@@ -2140,7 +2130,6 @@ Module Functions
 
     Public Sub subGetServerEmail(ByVal lDoc As Document)
 
-        Dim vTable As String = ""
         Dim vReceive As String = ""
 
         Dim lRow As Integer
@@ -2555,7 +2544,7 @@ Module Functions
 
                             If row.Item("SR_Role").ToString.ToUpper = "NTIER" Then
                                 Dim r As DataRow = dsNTierServers.Tables(0).NewRow
-                                r("Value") = CType(rowS.Item("S_Name").ToString, String)
+                                r("Value") = rowS.Item("S_Name").ToString
                                 dsNTierServers.Tables(0).Rows.Add(r)
                             End If
 

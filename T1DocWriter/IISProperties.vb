@@ -22,19 +22,17 @@ Public Class IISProperties
         dsProperties.Clear()
         gcIISProperties.DataSource = dsProperties.Tables(0)
 
-        Dim vText As String
-        vText = "IIS Properties - CiAnywhere - " + gSelectedCiAEnv
-        Me.Text = vText
+        Me.Text = "IIS Properties - CiAnywhere - " + gSelectedCiAEnv
 
         ' The environment match ignores case. With no Exit For, each matching row adds another
         ' five entries.
         For Each row As DataRow In dsIISSettings.Tables(0).Rows
             If row("I_Env").ToString.ToUpper = gSelectedCiAEnv.ToUpper Then
-                subAddProperties("IisApplicationPoolQueueLength", CStr(row("I_PoolQueueLength").ToString), "S")
-                subAddProperties("IisApplicationPoolRecyclingRegularTimeInterval", CStr(row("I_PoolRecyclingRegularTimeInterval").ToString), "S")
-                subAddProperties("IisApplicationPoolStartMode", CStr(row("I_PoolStartMode").ToString), "S")
-                subAddProperties("IisApplicationPoolIdleTimeoutAction", CStr(row("I_PoolIdleTimeoutAction").ToString), "S")
-                subAddProperties("IisApplicationPreloadEnabled", CStr(row("I_PreloadEnabled").ToString), "S")
+                subAddProperties("IisApplicationPoolQueueLength", row("I_PoolQueueLength").ToString, "S")
+                subAddProperties("IisApplicationPoolRecyclingRegularTimeInterval", row("I_PoolRecyclingRegularTimeInterval").ToString, "S")
+                subAddProperties("IisApplicationPoolStartMode", row("I_PoolStartMode").ToString, "S")
+                subAddProperties("IisApplicationPoolIdleTimeoutAction", row("I_PoolIdleTimeoutAction").ToString, "S")
+                subAddProperties("IisApplicationPreloadEnabled", row("I_PreloadEnabled").ToString, "S")
             End If
         Next
     End Sub

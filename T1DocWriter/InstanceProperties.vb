@@ -30,12 +30,12 @@ Public Class InstanceProperties
                 ' stored.
                 subAddProperties("Instance Name", row("InstanceOrAlias").ToString.Trim.ToUpper, "S")
                 subAddProperties("Server Name", row("PhysicalServer").ToString.Trim.ToUpper, "S")
-                subAddProperties("Version", CStr(row("InstanceType").ToString), "S")
-                subAddProperties("Service Pack", CStr(row("InstanceSP").ToString), "S")
-                subAddProperties("Collation", CStr(row("InstanceCollation").ToString), "S")
-                subAddProperties("Compatibility", CStr(row("Compatibility").ToString), "S")
-                subAddProperties("Version Number", CStr(row("Version").ToString), "S")
-                subAddProperties("Maximum Memory (MB)", CStr(row("MemoryInMB").ToString), "S")
+                subAddProperties("Version", row("InstanceType").ToString, "S")
+                subAddProperties("Service Pack", row("InstanceSP").ToString, "S")
+                subAddProperties("Collation", row("InstanceCollation").ToString, "S")
+                subAddProperties("Compatibility", row("Compatibility").ToString, "S")
+                subAddProperties("Version Number", row("Version").ToString, "S")
+                subAddProperties("Maximum Memory (MB)", row("MemoryInMB").ToString, "S")
                 Exit For
             End If
         Next
@@ -55,10 +55,8 @@ Public Class InstanceProperties
     End Sub
 
     Private Sub InstanceProperties_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim vText As String
         ' Replaces the title set in the designer.
-        vText = "RDBMS Properties - " + gTBInstance
-        Me.Text = vText
+        Me.Text = "RDBMS Properties - " + gTBInstance
 
         subProperties()
     End Sub

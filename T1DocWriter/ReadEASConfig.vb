@@ -59,8 +59,6 @@ Module ReadEASConfig
             ' Exceptions from any nested load also land here. Rows added before the failure stay
             ' in the data sets.
             MessageBox.Show("Cannot open XML file. Original error: " & ex.Message)
-        Finally
-
         End Try
     End Sub
 
@@ -534,15 +532,12 @@ Module ReadEASConfig
         Try
 
 
-            Dim fileXMLIn As String
             Dim xmlDoc As New XmlDocument
             Dim xmlNode As XmlNode
             Dim xmlNodes As XmlNodeList
             Dim newRow As DataRow
 
-            fileXMLIn = docName
-
-            xmlDoc.Load(fileXMLIn)
+            xmlDoc.Load(docName)
 
             xmlNodes = xmlDoc.SelectNodes("/Role/RoleProperties/RoleProperty")
             If xmlNodes.Count > 0 Then
@@ -592,14 +587,11 @@ Module ReadEASConfig
     Public Sub subGetEnvironmentsFromDocument(ByVal docName As String)
         Try
 
-            Dim fileXMLIn As String
             Dim xmlDoc As New XmlDocument
             Dim xmlNode As XmlNode
             Dim xmlNodes As XmlNodeList
 
-            fileXMLIn = docName
-
-            xmlDoc.Load(fileXMLIn)
+            xmlDoc.Load(docName)
 
             'EAS Suites
             xmlNodes = xmlDoc.SelectNodes("/EnvironmentsConfiguration/EnvironmentSuites/EnvironmentSuite/Environments/Environment")

@@ -367,8 +367,8 @@ Module Validation
                                 MinRAM = gNTierRAM
                             End If
                         Case Else
-                            If (MinRAM < 16) Then
-                                MinRAM = 16
+                            If (MinRAM < gCiARAM) Then
+                                MinRAM = gCiARAM
                             End If
                     End Select
 

@@ -22,7 +22,7 @@ Public Class frmDPServers
         gSelectedDPServer = ""
 
         ' Load servers
-        gcDPServer.DataSource = (dsDPQueues.Tables(0)).DefaultView.ToTable(True, {"DP_Env", "DP_Suite", "DP_Server", "DP_Service_Account", "DP_Name", "DP_Database"})
+        gcDPServer.DataSource = dsDPQueues.Tables(0).DefaultView.ToTable(True, {"DP_Env", "DP_Suite", "DP_Server", "DP_Service_Account", "DP_Name", "DP_Database"})
         gvDPServer.ActiveFilterString = String.Format("[DP_Suite] = '{0}' AND [DP_Env] = '{1}' and [DP_Database] = '{2}'",
                                                       gSelectedSuiteName, gSelectedEnvName, gTBDBDatabase)
 

@@ -24,35 +24,35 @@ Public Class frmServerFolders
             If item.CheckState = CheckState.Checked Then
                 If hasAddedFirst = False Then vFilter = lEnvSuiteFilter & "and ( "
                 ' Item values are the strings "1" to "5" from the designer.
-                If CInt(DirectCast(item, DevExpress.XtraEditors.Controls.ListBoxItem).Value) = 1 Then
+                If CInt(item.Value) = 1 Then
                     If hasAddedFirst = False Then
                         vFilter = vFilter & "[SF_DirCode] like '$%' "
                     Else
                         vFilter = vFilter & "OR [SF_DirCode] like '$%' "
                     End If
                     hasAddedFirst = True
-                ElseIf CInt(DirectCast(item, DevExpress.XtraEditors.Controls.ListBoxItem).Value) = 2 Then
+                ElseIf CInt(item.Value) = 2 Then
                     If hasAddedFirst = False Then
                         vFilter = vFilter & "[SF_DirCode] not like '$%' "
                     Else
                         vFilter = vFilter & "OR [SF_DirCode] not like '$%' "
                     End If
                     hasAddedFirst = True
-                ElseIf CInt(DirectCast(item, DevExpress.XtraEditors.Controls.ListBoxItem).Value) = 3 Then
+                ElseIf CInt(item.Value) = 3 Then
                     If hasAddedFirst = False Then
                         vFilter = vFilter & "[SF_DirPath] like '%:%' "
                     Else
                         vFilter = vFilter & "OR [SF_DirPath] like '%:%' "
                     End If
                     hasAddedFirst = True
-                ElseIf CInt(DirectCast(item, DevExpress.XtraEditors.Controls.ListBoxItem).Value) = 4 Then
+                ElseIf CInt(item.Value) = 4 Then
                     If hasAddedFirst = False Then
                         vFilter = vFilter & "[SF_DirPath] like '\\%' "
                     Else
                         vFilter = vFilter & "OR [SF_DirPath] like '\\%' "
                     End If
                     hasAddedFirst = True
-                ElseIf CInt(DirectCast(item, DevExpress.XtraEditors.Controls.ListBoxItem).Value) = 5 Then
+                ElseIf CInt(item.Value) = 5 Then
                     If hasAddedFirst = False Then
                         vFilter = vFilter & "[SF_DirPath] like '%..%' "
                     Else

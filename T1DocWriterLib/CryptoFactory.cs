@@ -180,7 +180,7 @@ namespace T1DocWriterLib
             int i;
             int crc;
 
-            crc = (int /* Int16 */)(- 1);
+            crc = -1;
             for (i = 0; i <= buffer.Count - 1; i++)
             {
                 int lowByte;

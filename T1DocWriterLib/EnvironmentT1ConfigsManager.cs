@@ -59,8 +59,7 @@ namespace T1DocWriterLib
                 throw new ApplicationException(string.Format("Could not load Server Console configuration found at {0}. Please specify a valid Installation Server Home Folder.", installationServerHomeFolder));
             }
 
-            var environmentT1Config = GetEnvironmentSettingsFromCiConfig(ciConfigFileDoc);
-            return environmentT1Config;
+            return GetEnvironmentSettingsFromCiConfig(ciConfigFileDoc);
         }
         private void Validate()
         {
@@ -92,8 +91,7 @@ namespace T1DocWriterLib
                     orderedConfigs.Add(databaseConfigurationSettings);
                 }
             }
-            var alphabeticOrderedList = orderedConfigs.OrderBy(ciConfig => ciConfig.Name).ToList();
-            return alphabeticOrderedList;
+            return orderedConfigs.OrderBy(ciConfig => ciConfig.Name).ToList();
         }
 
         public List<DatabaseConfigurationSettingsDatabase> GetConfigurationUniqueSortedDatabases(string configurationName)
@@ -142,8 +140,7 @@ namespace T1DocWriterLib
                     }
                 }
             }
-            var alphabeticOrderedList = orderedDatabases.OrderBy(ciDatabase => ciDatabase.DatabaseName).ToList();
-            return alphabeticOrderedList;
+            return orderedDatabases.OrderBy(ciDatabase => ciDatabase.DatabaseName).ToList();
         }
 
         private EnvironmentT1Config GetEnvironmentSettingsFromCiConfig(XContainer masterT1ConfigFileDoc)
