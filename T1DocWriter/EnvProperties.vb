@@ -112,7 +112,6 @@ Public Class EnvProperties
                 lSuiteValue = lDataRow("SE_EnablePackageFinalise").ToString
                 lPropertyType = "B"
                 subAddProperties(lSuiteProperty, lSuiteValue, lPropertyType)
-                'Changes for CPRGroup Access(CPR Properties)
 
                 If lDataRow("SE_CPRProductSetURI").ToString.Trim() <> "" Then
                     ' The CPR rows are only listed when the URI is non-blank after trimming. The

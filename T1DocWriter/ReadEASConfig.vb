@@ -464,7 +464,7 @@ Module ReadEASConfig
         ' Unreachable servers are only recorded here. Deleting from dsServers while its rows are
         ' being enumerated would break the For Each, so removal happens after the loop.
         For Each drComputer As DataRow In dsServers.Tables(0).Rows
-            'Task 30199: Verify servers are online and can be contacted
+            'Verify servers are online and can be contacted
             If funComputerFound(drComputer("S_Name").ToString) Then
                 'Get Os and ram
                 varResult = funGetOSAndRAM(drComputer("S_Name").ToString)

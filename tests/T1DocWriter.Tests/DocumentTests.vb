@@ -1,7 +1,7 @@
 Imports Pkg = DocumentFormat.OpenXml.Packaging
 Imports W = DocumentFormat.OpenXml.Wordprocessing
 
-''' <summary>Jobs 9 and 10: Document fills a template from the loaded sample and saves it in gAppPath.</summary>
+''' <summary>Document, for the site and the cloud transition, fills a template from the loaded sample and saves it in gAppPath.</summary>
 <Collection("Program")>
 Public Class DocumentTests
     Private ReadOnly fx As ProgramFixture
