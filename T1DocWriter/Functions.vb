@@ -1920,23 +1920,23 @@ Module Functions
                                             gDBType = rowDB.Item("DB_Type").ToString
                                             funLoadDataSet(sqlT1Connect, dsT1C, vConnectionString, gDBType)
 
-                                            For Each rowTFS As DataRow In dsT1C.Tables(0).Rows
+                                            For Each rowT1C As DataRow In dsT1C.Tables(0).Rows
                                                 Dim row As DataRow = DataSets.dsT1Connect.Tables(0).NewRow
                                                 row.Item("T1_Env") = rowDB.Item("DB_Env").ToString
-                                                row.Item("T1_MailboxUsername") = rowTFS.Item("T1_MailboxUsername").ToString
+                                                row.Item("T1_MailboxUsername") = rowT1C.Item("T1_MailboxUsername").ToString
                                                 row.Item("T1_Database") = rowDB.Item("DB_Name").ToString
-                                                row.Item("T1_MailboxAddress") = rowTFS.Item("T1_MailboxAddress").ToString
-                                                row.Item("T1_MailboxDisplayName") = rowTFS.Item("T1_MailboxDisplayName").ToString
-                                                row.Item("T1_SMTPHost") = rowTFS.Item("T1_SMTPHost").ToString
-                                                row.Item("T1_SMTPPort") = rowTFS.Item("T1_SMTPPort").ToString
-                                                row.Item("T1_EnableSSLSend") = rowTFS.Item("T1_EnableSSLSend").ToString
-                                                row.Item("T1_EnableAuthSend") = rowTFS.Item("T1_EnableAuthSend").ToString
-                                                row.Item("T1_POP3Host") = rowTFS.Item("T1_POP3Host").ToString
-                                                row.Item("T1_POP3Port") = rowTFS.Item("T1_POP3Port").ToString
-                                                row.Item("T1_IMAPHost") = rowTFS.Item("T1_IMAPHost").ToString
-                                                row.Item("T1_IMAPPort") = rowTFS.Item("T1_IMAPPort").ToString
-                                                row.Item("T1_EnableSSLReceive") = rowTFS.Item("T1_EnableSSLReceive").ToString
-                                                row.Item("T1_EnableAuthReceive") = rowTFS.Item("T1_EnableAuthReceive").ToString
+                                                row.Item("T1_MailboxAddress") = rowT1C.Item("T1_MailboxAddress").ToString
+                                                row.Item("T1_MailboxDisplayName") = rowT1C.Item("T1_MailboxDisplayName").ToString
+                                                row.Item("T1_SMTPHost") = rowT1C.Item("T1_SMTPHost").ToString
+                                                row.Item("T1_SMTPPort") = rowT1C.Item("T1_SMTPPort").ToString
+                                                row.Item("T1_EnableSSLSend") = rowT1C.Item("T1_EnableSSLSend").ToString
+                                                row.Item("T1_EnableAuthSend") = rowT1C.Item("T1_EnableAuthSend").ToString
+                                                row.Item("T1_POP3Host") = rowT1C.Item("T1_POP3Host").ToString
+                                                row.Item("T1_POP3Port") = rowT1C.Item("T1_POP3Port").ToString
+                                                row.Item("T1_IMAPHost") = rowT1C.Item("T1_IMAPHost").ToString
+                                                row.Item("T1_IMAPPort") = rowT1C.Item("T1_IMAPPort").ToString
+                                                row.Item("T1_EnableSSLReceive") = rowT1C.Item("T1_EnableSSLReceive").ToString
+                                                row.Item("T1_EnableAuthReceive") = rowT1C.Item("T1_EnableAuthReceive").ToString
                                                 DataSets.dsT1Connect.Tables(0).Rows.Add(row)
                                             Next
                                             ' Cleared so the next database's rows are not mixed
